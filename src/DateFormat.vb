@@ -7,37 +7,15 @@ Module DateFormat
     Private Const LOCALE_SSHORTDATE As Short = &H1F
 
     ''' <summary>
-    ''' Sets the short date format of the system default locale to dd/MM/yyyy, and only when it
-    ''' differs. The setting is system-wide, so it outlasts this process.
+    ''' Sets the short date format of this process to dd/MM/yyyy, and only when it differs.
     ''' </summary>
     Public Sub ChangeDateFormat()
-        Dim sShortDateFormat As String = String.Empty
-        Dim iLang As Integer
-        Dim rResult As Integer
+        Dim Culture As Globalization.CultureInfo = CType(Threading.Thread.CurrentThread.CurrentCulture.Clone(), Globalization.CultureInfo)
 
-        'Call WinAPI to get the DEFAULT system locale
-        iLang = GetSystemDefaultLCID()
-
-        'Get the system short date format
-        rResult = GetLocaleInfo(iLang, LOCALE_SSHORTDATE, sShortDateFormat, Len(sShortDateFormat))
-
-        ' The first call passes a zero-length buffer, so it returns the required size, including
-        ' the terminating null.
-        If rResult <> 0 Then
-            'Adjust the length of the buffer
-            sShortDateFormat = Space$(rResult)
-
-            'Call the function a second time to get the actual short date format setting
-            rResult = GetLocaleInfo(iLang, LOCALE_SSHORTDATE, sShortDateFormat, sShortDateFormat.Length)
-
-            ' rResult counts the terminating null. For example, "M/d/yyyy" returns 9, and
-            ' Left(..., 8) yields the format itself.
-            If rResult <> 0 Then
-                'Remove last null character
-                If Left(sShortDateFormat, rResult - 1) <> "dd/MM/yyyy" Then
-                    SetLocaleInfo(iLang, LOCALE_SSHORTDATE, "dd/MM/yyyy")
-                End If
-            End If
+        If Culture.DateTimeFormat.ShortDatePattern <> "dd/MM/yyyy" Then
+            Culture.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = Culture
         End If
 
     End Sub

@@ -137,7 +137,7 @@ Public Class FrmReg
         Dim CfgDataTable As DataTable = Nothing
 
 
-        EncryptString = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\CompanyName\ProductName\MyKey", "MyVal", "Default Value"))
+        EncryptString = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\CompanyName\ProductName\MyKey", "MyVal", Nothing))
 
         If EncryptString Is Nothing Then
             SetRegistrationInfo()
@@ -277,8 +277,10 @@ Public Class FrmReg
         Dim lpFileSystemNameBuffer As String = Space(1024)
         Dim keyReturn As Integer
 
-        'Get the Volume Information for the C-Drive
-        keyReturn = GetVolumeInformation(RootPathName, VolumeNameBuffer, Len(VolumeNameBuffer), MSN, lpMaximumComponentLength, lpFileSystemFlags, lpFileSystemNameBuffer, lpFileSystemNameBuffer.Length)
+        'Get the ID of the system volume
+        Dim Stat As Mono.Unix.Native.Statvfs
+        keyReturn = Mono.Unix.Native.Syscall.statvfs("/", Stat) + 1
+        MSN = CInt(Stat.f_fsid And &H7FFFFFFFUL)
         If keyReturn = 0 Then
             'Something went wrong so tell them and return nothing
             MessageBox.Show("Error getting volume information.", "Error Getting Information", MessageBoxButtons.OK, MessageBoxIcon.Warning)

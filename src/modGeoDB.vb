@@ -286,7 +286,7 @@ Module modGeoDB
     ''' </summary>
     Dim DisplayOrder As Short = 0
 
-    Public Function FillGrid_WithCheck(ByVal Dset As DataSet, ByVal TableName As String, ByVal Gride As System.Windows.Forms.DataGridView, ByVal SortColumn As String, Optional ByVal SortOrder As System.ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending) As Boolean
+    Public Function FillGrid_WithCheck(ByVal Dset As DataSet, ByVal TableName As String, ByVal Gride As System.Windows.Forms.DataGridView, ByVal SortColumn As String, Optional ByVal SortOrder As System.ComponentModel.ListSortDirection = System.ComponentModel.ListSortDirection.Ascending) As Boolean
         'This function is used to fill a DataGridView
         Application.DoEvents()
         If Dset.Tables(TableName) IsNot Nothing Then
@@ -298,7 +298,7 @@ Module modGeoDB
         End If
         Return True
     End Function
-    Public Function FillGrid_UsingBindingSource(ByVal DataSource As BindingSource, ByVal Gride As System.Windows.Forms.DataGridView, ByVal SortColumn As String, Optional ByVal SortOrder As System.ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending) As Boolean
+    Public Function FillGrid_UsingBindingSource(ByVal DataSource As BindingSource, ByVal Gride As System.Windows.Forms.DataGridView, ByVal SortColumn As String, Optional ByVal SortOrder As System.ComponentModel.ListSortDirection = System.ComponentModel.ListSortDirection.Ascending) As Boolean
         'This function is used to fill a DataGridView
         Application.DoEvents()
         If DataSource IsNot Nothing Then
@@ -307,7 +307,7 @@ Module modGeoDB
         End If
         Return True
     End Function
-    Public Function FillGrid_WithCheck(ByVal dt As DataTable, ByVal Gride As System.Windows.Forms.DataGridView, ByVal SortColumn As String, Optional ByVal SortOrder As System.ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending) As Boolean
+    Public Function FillGrid_WithCheck(ByVal dt As DataTable, ByVal Gride As System.Windows.Forms.DataGridView, ByVal SortColumn As String, Optional ByVal SortOrder As System.ComponentModel.ListSortDirection = System.ComponentModel.ListSortDirection.Ascending) As Boolean
         'This function is used to fill a DataGridView
         Application.DoEvents()
         If dt IsNot Nothing Then
