@@ -109,9 +109,8 @@ Module Backup_Restore
             Exit Sub
         End Try
 
-        ' This folder name is month-day-year without padding. For example, month 3, day 5 gives
-        ' "3-5-" followed by the year.
-        Dir = Dest & "\Backup\" & dat.Month & "-" & dat.Day & "-" & dat.Year
+        ' The folder that BackUp writes for that date: day-month-year, padded as in TableBackup.
+        Dir = Dest & "\Backup\" & Format(dat.Day, "00") & "-" & Format(dat.Month, "00") & "-" & dat.Year
         ConOpen()
 
         Dim tableSchema = New OleDb.OleDbSchemaGuid
@@ -120,8 +119,8 @@ Module Backup_Restore
         tablesTable = DBConn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
 
         ' The schema must be read before the data; otherwise ReadXml infers the columns.
-        DBNewDS.ReadXmlSchema(Dir + "/BackUp.xsd")
-        DBNewDS.ReadXml(Dir + "/BackUp.xml")
+        DBNewDS.ReadXmlSchema(Dir + "/ZENLETRA_BackUp.hxsd")
+        DBNewDS.ReadXml(Dir + "/ZENLETRA_BackUp.hxml")
 
         DBDataSet.Clear()
         ' Rows loaded by ReadXml are in the Added state, and Merge keeps that state, so Update
@@ -143,12 +142,10 @@ Module Backup_Restore
                     MessageBox.Show(ex.Message & ".source=" & ex.Source & "in table" & tableName)
                 Finally
                     DBDataAdapter.Dispose()
-
-                    conClose()
-
                 End Try
             End If
         Next
+        conClose()
 
 
 

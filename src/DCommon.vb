@@ -1,4 +1,6 @@
 Imports System.Data.OleDb
+Imports DocumentFormat.OpenXml.Packaging
+Imports DocumentFormat.OpenXml.Spreadsheet
 
 ''' <summary>
 ''' The program's one database connection and the helpers that every form uses to read and write
@@ -152,6 +154,30 @@ Module DCommon
         End If
         DGV.Columns.Insert(Index, Cmb)
     End Sub
+
+    ''' <summary>Asks where to save, then writes the grid's visible columns and rows as a workbook.</summary>
+    Public Sub Export_To_Xls(ByVal DGV As DataGridView, ByVal OpenAfter As Boolean)
+        Dim Sfd As New SaveFileDialog With {.Filter = "Excel Workbook (*.xlsx)|*.xlsx", .InitialDirectory = Application.StartupPath, .FileName = DGV.Name & ".xlsx"}
+        If Sfd.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim Cols As List(Of DataGridViewColumn) = DGV.Columns.Cast(Of DataGridViewColumn).Where(Function(C) C.Visible).OrderBy(Function(C) C.DisplayIndex).ToList()
+        Dim Data As New SheetData
+        Data.AppendChild(New Row(Cols.Select(Function(C) XlsCell(C.HeaderText))))
+        For Each R As DataGridViewRow In DGV.Rows
+            If R.Visible And Not R.IsNewRow Then Data.AppendChild(New Row(Cols.Select(Function(C) XlsCell(R.Cells(C.Index).Value))))
+        Next
+        Using Doc As SpreadsheetDocument = SpreadsheetDocument.Create(Sfd.FileName, DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook)
+            Dim WbPart As WorkbookPart = Doc.AddWorkbookPart()
+            Dim WsPart As WorksheetPart = WbPart.AddNewPart(Of WorksheetPart)()
+            WsPart.Worksheet = New Worksheet(Data)
+            WbPart.Workbook = New Workbook(New Sheets(New Sheet With {.Id = WbPart.GetIdOfPart(WsPart), .SheetId = 1, .Name = "Sheet1"}))
+        End Using
+        If OpenAfter Then Process.Start(Sfd.FileName)
+    End Sub
+
+    Private Function XlsCell(ByVal Value As Object) As Cell
+        If IsNumeric(Value) AndAlso Not TypeOf Value Is String Then Return New Cell(New CellValue(CDbl(Value).ToString(Globalization.CultureInfo.InvariantCulture))) With {.DataType = CellValues.Number}
+        Return New Cell(New InlineString(New Text(If(IsDBNull(Value) OrElse Value Is Nothing, "", CStr(Value))))) With {.DataType = CellValues.InlineString}
+    End Function
 
     Public Function ReplaceCharacterIn_EncryptedText(ByVal Text As String, ByVal Mode As String) As String
         If Mode = "ADD" Then Return Text.Replace("+", "-").Replace("/", "_").Replace("=", ".")

@@ -26,9 +26,9 @@ Public Class FrmChangePassWord
                                                       User_NCodes)
             Temp.Tables(0).ImportRow(MyDR(0))
             If Temp.Tables("User_Master").Rows.Count < 1 Then Exit Sub
-            Ctl.DataSource = Temp.Tables("User_Master")
             Ctl.ValueMember = "User_NCode"
             Ctl.DisplayMember = "User_ACode"
+            Ctl.DataSource = Temp.Tables("User_Master")
             TxtUserName.Text = Temp.Tables("User_Master").Rows(0).Item("User_ACode")
 
         Catch ex As Exception
@@ -109,6 +109,7 @@ Public Class FrmChangePassWord
             With MyDR(0)
                 .Item("Passwords") = TxtNewPW.Text.Trim
             End With
+            UpdateDataTable(MDset.Tables(TableName))
             MSTR = Serialize(MDset, "<dataset-key>")
             WriteToFile(ProjectPath & "MasterData.DB", MSTR)
             MsgBox("Password Change Successfully", MsgBoxStyle.Information)

@@ -8,6 +8,17 @@ Public Class FrmLogin
                 If DR("User_ACode") = TxtUserID.Text.Trim AndAlso DR("Passwords") = TxtPassword.Text AndAlso CBool(DR("ActiveFlag")) Then
                     User_ACodes = DR("User_ACode")
                     User_NCodes = DR("User_NCode")
+                    If DirecFileOpenMode Then
+                        GeoDBMode = False
+                        GeoDsetPath = DirectOpenFilePath
+                        MainDset = DsetProtect.Open_XML_File(GeoDsetPath, CALTETRO_File_Password)
+                        With MainDset.Tables(0).Rows(0)
+                            GeoDsetOrg = DsetProtect.Deserialize(.Item("OrgData"), CALTETRO_File_Password)
+                            GeoDsetUpd = DsetProtect.Deserialize(.Item("UpdData"), CALTETRO_File_Password)
+                            If .Item("PreData") <> "" Then GeoDsetPre = DsetProtect.Deserialize(.Item("PreData"), CALTETRO_File_Password)
+                            DBManageDset = DsetProtect.Deserialize(.Item("MasterDB"), CALTETRO_File_Password)
+                        End With
+                    End If
                     FrmMain.Show()
                     Me.Close()
                     Exit Sub

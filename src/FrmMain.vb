@@ -7,8 +7,17 @@ Public Class FrmMain
         Next
         Dim Rights As DataRow = MDset.Tables("User_Master").Select("User_NCode=" & User_NCodes)(0)
         AddMenu("&File", "Side Bar", AddressOf ShowSideBar)
+        AddMenu("&File", "Backup", AddressOf ProcBackUp)
+        AddMenu("&File", "Restore", AddressOf ProcRestore)
         AddMenu("&File", "Log Off", Sub() ProcLogOff())
         AddMenu("&File", "Exit", Sub() Me.Close())
+        AddMenu("&Data", "Indices", Sub() If DataLoaded(GeoDsetOrg) Then ShowChild(New frmIndices))
+        AddMenu("&Data", "Data Validation", Sub() If DataLoaded(DsetValidation) Then ShowChild(New frmDataValidation))
+        AddMenu("&Data", "Customized Export", Sub() If DataLoaded(GeoDsetOrg) Then ShowChild(New frmCustomized))
+        AddMenu("&Data", "Village Profile", AddressOf ProcVillageProfile)
+        AddMenu("&Weather", "WMP Entry", Sub() ShowChild(New FrmWMP_Entry))
+        AddMenu("&Weather", "WMP Data Export", Sub() ShowChild(New FrmWMP_DataExport))
+        AddMenu("&Weather", "WMS Service", Sub() ShowChild(New frmWMS_Service))
         AddMenu("&Users", "User Management", Sub() ShowChild(New FrmUserManagementNew)).Enabled = CBool(Rights("User_Management"))
         AddMenu("&Users", "Change Password", Sub() ShowChild(New FrmChangePassWord))
         ShowSideBar()
@@ -31,14 +40,53 @@ Public Class FrmMain
     Private Sub ShowSideBar()
         Dim SideBar As New FrmSideBar
         ShowChild(SideBar)
-        SideBar.CmdNotepad.Enabled = True
-        SideBar.CmdCalculator.Enabled = True
-        SideBar.CmdClient_Details.Enabled = True
+        With SideBar
+            .CmdNotepad.Text = "&CALTETRO Methodology" : .CmdNotepad.Enabled = True
+            .CmdCalculator.Text = "&Data Validation Doc" : .CmdCalculator.Enabled = True
+            .CmdClient_Details.Text = "Select Database" : .CmdClient_Details.Enabled = True
+        End With
     End Sub
 
     Private Sub TS_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim Child As Object = Me.ActiveMdiChild
         If Child IsNot Nothing Then Child.procActiveFrmTransaction(CType(sender, ToolStripItem).Tag)
+    End Sub
+
+    Private Function DataLoaded(ByVal DSet As DataSet) As Boolean
+        If DSet.Tables.Count = 0 Then MessageBox.Show("Kindly select a database first.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return DSet.Tables.Count > 0
+    End Function
+
+    Private Sub ProcVillageProfile()
+        If Not DataLoaded(GeoDsetOrg) Then Exit Sub
+        SelectedVLGs = ""
+        Dim Frm As New FrmVlgSelection
+        Frm.ShowDialog()
+        If SelectedVLGs = "" Then Exit Sub
+        Dim Fb As New FolderBrowserDialog
+        If Fb.ShowDialog() <> DialogResult.OK Then Exit Sub
+        For Each ID As String In SelectedVLGs.Split(",")
+            MsWords.Export_Data_IntoWord(GeoDsetOrg, GeoDsetUpd, CInt(ID), Fb.SelectedPath, False, True)
+        Next
+        MessageBox.Show("The reports has been prepared and stored at desired location.", "Intimation", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    Private Function SelectBackupFolder() As Boolean
+        Dim Fb As New FolderBrowserDialog
+        If Fb.ShowDialog() <> DialogResult.OK Then Return False
+        Backup_Restore.DestPath = Fb.SelectedPath
+        GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
+        Return True
+    End Function
+
+    Private Sub ProcBackUp()
+        If SelectBackupFolder() Then Backup_Restore.BackUp()
+    End Sub
+
+    Private Sub ProcRestore()
+        If Not SelectBackupFolder() Then Exit Sub
+        Dim BackupDate As String = InputBox("Date of the backup to restore", "Restore", Today.ToShortDateString())
+        If IsDate(BackupDate) Then Backup_Restore.restore(CDate(BackupDate))
     End Sub
 
     Public Sub ProcLogOff()

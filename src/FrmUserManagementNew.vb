@@ -49,7 +49,7 @@ Public Class FrmUserManagementNew
             Errpro.SetError(TxtPW, "Please enter Password")
             MsgBox(Errpro.GetError(TxtPW), MsgBoxStyle.Critical)
             TxtPW.Focus()
-        ElseIf TxtPW.Text.Trim.Length < 5 Or TxtUserID.Text.Trim.Length > TxtPW.MaxLength Then
+        ElseIf TxtPW.Text.Trim.Length < 5 Or TxtPW.Text.Trim.Length > TxtPW.MaxLength Then
             ErrPro.SetError(TxtPW, "Please enter Password minimum 5 characters and maximum " & TxtPW.MaxLength & " characters")
             MsgBox(Errpro.GetError(TxtPW), MsgBoxStyle.Critical)
             TxtPW.Focus()
