@@ -34,6 +34,8 @@ Public Class FrmMain
 
     Private Sub ShowChild(ByVal Frm As Form)
         Frm.MdiParent = Me
+        ' The handle is made while the form is hidden, so that Load comes before Activated under Mono too.
+        Frm.Handle.ToString()
         Frm.Show()
     End Sub
 

@@ -102,7 +102,8 @@ Namespace Global.System.Data.OleDb
             If bytes Then Return GetType(Byte())
             If real Then Return GetType(Double)
             If whole Then Return If(big, GetType(Long), GetType(Integer))
-            Return GetType(String)
+            ' No value to go by: the computed columns of the stored queries are mostly numbers.
+            Return GetType(Double)
         End Function
 
         Shared Function Coerce(v As Object, t As Type) As Object

@@ -9,6 +9,7 @@ Namespace Global.System.Data.OleDb
         Inherits DbDataAdapter
 
         Public Event RowUpdating As EventHandler(Of RowUpdatingEventArgs)
+        Friend Builder As OleDbCommandBuilder
 
         Public Sub New()
         End Sub
@@ -126,7 +127,11 @@ Namespace Global.System.Data.OleDb
             If adapter Is MyBase.DataAdapter Then
                 RemoveHandler CType(adapter, OleDbDataAdapter).RowUpdating, AddressOf OnRowUpdating
             Else
-                AddHandler CType(adapter, OleDbDataAdapter).RowUpdating, AddressOf OnRowUpdating
+                ' As OleDb's adapter does, a new command builder silently replaces the one registered before.
+                Dim a As OleDbDataAdapter = CType(adapter, OleDbDataAdapter)
+                If a.Builder IsNot Nothing Then RemoveHandler a.RowUpdating, AddressOf a.Builder.OnRowUpdating
+                a.Builder = Me
+                AddHandler a.RowUpdating, AddressOf OnRowUpdating
             End If
         End Sub
 

@@ -8,10 +8,13 @@ Imports System.Reflection
 Public Module Helpers
     Public Messages As New List(Of String)
     Public Answer As Func(Of String, DialogResult) = Function(Text) DialogResult.OK
+    ' The paths that the next file and folder dialogs return, in turn; when none is left they are cancelled.
+    Public Paths As New Queue(Of String)
     Private WithEvents Watch As New Timer With {.Interval = 50}
 
     Public Sub Reset()
         Messages.Clear()
+        Paths.Clear()
         Answer = Function(Text) DialogResult.OK
         ' FrmReg takes the first command-line argument as a file to open; here it is the runner's.
         DirecFileOpenMode = False
@@ -31,9 +34,39 @@ Public Module Helpers
                 Dim Text As String = Frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
                 Messages.Add(Text)
                 Frm.DialogResult = Answer(Text)
+            ElseIf Frm.GetType().Name = "DialogForm" AndAlso Frm.Visible Then
+                Dim Dialog As Object = Frm.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
+                If Paths.Count = 0 Then
+                    Frm.DialogResult = DialogResult.Cancel
+                ElseIf TypeOf Dialog Is FileDialog Then
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog), ComboBox).Text = Paths.Dequeue()
+                    CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog), Button).PerformClick()
+                Else
+                    GetType(FolderBrowserDialog).GetField("selectedPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Dialog, Paths.Dequeue())
+                    Frm.DialogResult = DialogResult.OK
+                End If
             End If
         Next
     End Sub
+
+    ''' <summary>Makes the test geodatabase from the text files under Data, in the folder given.</summary>
+    Public Function MakeGdb(ByVal Folder As String, Optional ByVal Options As String = "") As String
+        Dim Gdb As String = Path.Combine(Folder, "test.gdb")
+        Process.Start(New ProcessStartInfo("sh", "Data/make_gdb.sh """ & Gdb & """ " & Options) With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
+        Return Gdb
+    End Function
+
+    ''' <summary>Imports the test geodatabase through frmDBSelection and saves it as a .caltetro file.</summary>
+    Public Function Import(ByVal Folder As String, ByVal Options As String, ByVal LatLong As Boolean) As String
+        Paths.Enqueue(MakeGdb(Folder, Options))
+        Paths.Enqueue(Path.Combine(Folder, "test.caltetro"))
+        IsLatLongRequired = LatLong
+        Dim Frm As New frmDBSelection
+        Frm.Show()
+        Frm.rbGeoDB.Checked = True
+        Frm.btnLoadDB.PerformClick()
+        Return Path.Combine(Folder, "test.caltetro")
+    End Function
 
     ''' <summary>Logs in through FrmLogin, as FrmReg opens it for a registered copy.</summary>
     Public Function LogIn(ByVal UserID As String, ByVal Password As String) As FrmMain

@@ -1,0 +1,59 @@
+<TestFixture> Public Class ImportTests
+    Private Work As String = Path.Combine(Path.GetTempPath(), "caltetro-import")
+
+    <SetUp> Public Sub SetUp()
+        Helpers.Reset()
+        FreshDatabase()
+        If Directory.Exists(Work) Then Directory.Delete(Work, True)
+        Directory.CreateDirectory(Work)
+        LogIn("admin", "admin123")
+    End Sub
+
+    <TearDown> Public Sub TearDown()
+        CloseAllForms()
+    End Sub
+
+    <Test> Public Sub ImportingTheTestGeodatabaseSavesAFileThatOpensBack()
+        Dim File As String = Import(Work, "", True)
+        Assert.AreEqual("CALTETRO data file has been stored at desired location. Now, kindly validate the data in the next step.", Messages.Last())
+        Dim Settlement As DataTable = GeoDsetOrg.Tables("settlement")
+        Assert.AreEqual(3, Settlement.Rows.Count)
+        Assert.AreEqual(27.1, Settlement.Rows.Find(110101)("LatY"), 0.000001)
+        Assert.AreEqual(85.1, Settlement.Rows.Find(110101)("LongX"), 0.000001)
+        Assert.AreEqual(1, Settlement.Rows.Find(110101)("Village_Priority_Rank"))
+        Assert.AreEqual(2, GeoDsetOrg.Tables("activity_zone").Rows.Count)
+        Assert.AreEqual(4, GeoDsetOrg.Tables("living_zone").Rows.Count)
+        Assert.AreEqual(3, GeoDsetOrg.Tables("Dashboard").Rows.Count)
+        Assert.AreEqual(3, GeoDsetOrg.Tables("Analysis").Rows.Count)
+        Dim Risk As Object = Settlement.Rows.Find(110101)("mhz_Risk")
+
+        GeoDsetOrg = New DataSet
+        Paths.Enqueue(File)
+        Dim Frm As New frmDBSelection
+        Frm.Show()
+        Frm.rbOLD_DB.Checked = True
+        Frm.btnLoadDB.PerformClick()
+        Assert.AreEqual(3, GeoDsetOrg.Tables("settlement").Rows.Count)
+        Assert.AreEqual(Risk, GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk"))
+        Assert.AreEqual(4, GeoDsetOrg.Tables("living_zone").Rows.Count)
+        Assert.AreEqual(3, GeoDsetOrg.Tables("Analysis").Rows.Count)
+    End Sub
+
+    <Test> Public Sub MissingExposureTablesAreOfferedForCalculation()
+        Answer = Function(Text) If(Text.StartsWith("Physical exposure"), DialogResult.Yes, DialogResult.OK)
+        Import(Work, "--no-exposure", False)
+        Assert.IsTrue(Messages(0).StartsWith("Physical exposure of activity zone has not calculated"))
+        Assert.IsTrue(Messages(1).StartsWith("Physical exposure of Infrastructure has not calculated"))
+        Assert.IsFalse(GeoDsetOrg.Tables("settlement").Columns.Contains("LatY"))
+        Assert.IsTrue(Messages.Last().StartsWith("CALTETRO data file has been stored"), String.Join(vbLf, Messages))
+    End Sub
+
+    <Test> Public Sub AWrongPasswordDoesNotOpenTheFile()
+        Dim File As String = Path.Combine(Work, "x.caltetro")
+        Dim DSet As New DataSet
+        DSet.Tables.Add("tDT").Columns.Add("OrgData")
+        DsetProtect.Save_XML_File(File, DSet, "", CALTETRO_File_Password)
+        Assert.AreEqual(1, DsetProtect.Open_XML_File(File, CALTETRO_File_Password).Tables.Count)
+        Assert.Catch(Sub() DsetProtect.Open_XML_File(File, "CALTETRO_2015"))
+    End Sub
+End Class
