@@ -182,9 +182,9 @@ ORDER BY s.dorvomex_id, w.HazardName;
 
 -- The 3 x 3 vulnerability/exposure matrix of frmIndices: rows by ID (vulnerability low, medium,
 -- high), cells 2 to 4 are ExpLow, ExpMedium, ExpHigh; UpdateDashboard fills the counts.
-CREATE VIEW Dashboard AS SELECT 1 AS ID, 'Low' AS Vulnerability, 0 AS ExpLow, 0 AS ExpMedium, 0 AS ExpHigh
-UNION ALL SELECT 2, 'Medium', 0, 0, 0
-UNION ALL SELECT 3, 'High', 0, 0, 0;
+CREATE VIEW Dashboard AS SELECT 1 AS ID, 'Vulnerability Low' AS Particular, 0 AS ExpLow, 0 AS ExpMedium, 0 AS ExpHigh
+UNION ALL SELECT 2, 'Vulnerability Medium', 0, 0, 0
+UNION ALL SELECT 3, 'Vulnerability High', 0, 0, 0;
 
 -- ===== Analysis queries (frmDBSelection joins them to settlement as Analysis) =====
 -- Living zone totals per settlement.
@@ -547,7 +547,9 @@ INSERT INTO DB_Management (Tables, Field_Name, DataType, Display_Name, Caption, 
 ('settlement', 'Total_Population', 'System.Int32', 'Total Population', 'Population of the settlement', 1, 'p1', 'Sum(Child(set_lz).p1)', 'B001', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error'),
 ('settlement', 'Total_Household', 'System.Int32', 'Total Households', 'Households of the settlement', 1, 'h1a,h1b,h1c,h1d,h1e', 'Sum(Child(set_lz).h1a) + Sum(Child(set_lz).h1b) + Sum(Child(set_lz).h1c) + Sum(Child(set_lz).h1d) + Sum(Child(set_lz).h1e)', 'B002', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error'),
 ('settlement', 'Susceptibility', 'System.Double', 'Susceptibility', 'Susceptibility of the settlement', 1, 'mhz_Susceptibility', 'Avg(Child(set_az).mhz_Susceptibility)', 'B003', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error'),
-('settlement', 'Adaptive_Capacity', 'System.Double', 'Adaptive Capacity', 'Adaptive capacity of the settlement', 1, 'mhz_Adaptive_Capacity', 'Avg(Child(set_az).mhz_Adaptive_Capacity)', 'B004', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error');
+('settlement', 'Adaptive_Capacity', 'System.Double', 'Adaptive Capacity', 'Adaptive capacity of the settlement', 1, 'mhz_Adaptive_Capacity', 'Avg(Child(set_az).mhz_Adaptive_Capacity)', 'B004', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error'),
+('settlement', 'dorvomex_id', 'System.Int32', 'DORVOMEX ID', 'DORVOMEX ID of the settlement', 1, NULL, NULL, 'A001', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error'),
+('settlement', 'stlmnt_n_en', 'System.String', 'Settlement Name', 'Name of the settlement', 1, NULL, NULL, 'A002', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, NULL, 0, 0, 1, NULL, NULL, NULL, NULL, 'Error');
 -- Source-table checks only (no Tables): keys, names and relations of the geodatabase layers.
 INSERT INTO DB_Management (Tables, Field_Name, DataType, Display_Name, Caption, ReadOnly, TrigerField, ExecuteScript, DisplayOrder, VisibleField, dgvColumnType, ListItemTable, ListValueField, ListDisplayField, Activity_Type, Activity_Name, Weightages, PositiveValue, ValueField, OrgTables, RequiredField, ValidationField, AllowNullValue, ValidMinValue, ValidMaxValue, ValidValue, InvalidValue, IssuesType) VALUES
 (NULL, 'dorvomex_id', 'System.Int32', 'DORVOMEX ID', 'DORVOMEX ID', 0, NULL, NULL, 'V001', 1, 'Text', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, 'adm1,adm2,settlement,activity_zone,living_zone,vuln_param_stlmnt', 1, 1, 0, NULL, NULL, NULL, NULL, 'Error'),

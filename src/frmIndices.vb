@@ -457,7 +457,7 @@ Public Class frmIndices
             ' captured in Column_Changing.
             If e.ProposedValue < 0 Or e.ProposedValue > 100 Then
                 MessageBox.Show("Kindly enter value within 0 to 100", "Message", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-                e.ProposedValue = Me.DataOldItem
+                e.Row(e.Column) = Me.DataOldItem
             End If
         End If
 
