@@ -69,7 +69,6 @@ Partial Class FrmWMP_DataExport
         Me.dtObservationDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dtObservationDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtObservationDate.Location = New System.Drawing.Point(257, 363)
-        Me.dtObservationDate.MaxDate = New Date(2020, 1, 1, 0, 0, 0, 0)
         Me.dtObservationDate.MinDate = New Date(2014, 1, 1, 0, 0, 0, 0)
         Me.dtObservationDate.Name = "dtObservationDate"
         Me.dtObservationDate.Size = New System.Drawing.Size(154, 22)

@@ -42,7 +42,7 @@ Public Class FrmWMP_DataExport
 
     Private Sub CmdOK_Click(sender As Object, e As EventArgs) Handles CmdOK.Click
         Dim dSet As New DataSet
-        OpenDataSet("WMP_Source", "Select * from WMP where Observation_Date=#" & dtObservationDate.Value.Date & "#", dSet)
+        OpenDataSet("WMP_Source", "Select * from WMP where Observation_Date=#" & Format(dtObservationDate.Value.Date, "yyyy-MM-dd") & "#", dSet)
         If dSet.Tables("WMP_Source").Rows.Count = 0 Then
             MessageBox.Show("No any data exist on the given date.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub

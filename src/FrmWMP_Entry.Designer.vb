@@ -275,6 +275,8 @@ Partial Class FrmWMP_Entry
         'numRainfallAmount
         '
         Me.numRainfallAmount.Location = New System.Drawing.Point(550, 222)
+        Me.numRainfallAmount.DecimalPlaces = 2
+        Me.numRainfallAmount.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
         Me.numRainfallAmount.Name = "numRainfallAmount"
         Me.numRainfallAmount.Size = New System.Drawing.Size(99, 20)
         Me.numRainfallAmount.TabIndex = 116
@@ -325,6 +327,7 @@ Partial Class FrmWMP_Entry
         Me.numMinTemp.Location = New System.Drawing.Point(550, 122)
         Me.numMinTemp.Maximum = New Decimal(New Integer() {50, 0, 0, 0})
         Me.numMinTemp.Minimum = New Decimal(New Integer() {50, 0, 0, -2147483648})
+        Me.numMinTemp.DecimalPlaces = 2
         Me.numMinTemp.Name = "numMinTemp"
         Me.numMinTemp.Size = New System.Drawing.Size(99, 20)
         Me.numMinTemp.TabIndex = 113
@@ -335,6 +338,7 @@ Partial Class FrmWMP_Entry
         Me.numMaxTemp.Location = New System.Drawing.Point(550, 89)
         Me.numMaxTemp.Maximum = New Decimal(New Integer() {50, 0, 0, 0})
         Me.numMaxTemp.Minimum = New Decimal(New Integer() {50, 0, 0, -2147483648})
+        Me.numMaxTemp.DecimalPlaces = 2
         Me.numMaxTemp.Name = "numMaxTemp"
         Me.numMaxTemp.Size = New System.Drawing.Size(99, 20)
         Me.numMaxTemp.TabIndex = 112
@@ -342,6 +346,8 @@ Partial Class FrmWMP_Entry
         'numWindSpeed
         '
         Me.numWindSpeed.Location = New System.Drawing.Point(550, 20)
+        Me.numWindSpeed.DecimalPlaces = 2
+        Me.numWindSpeed.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
         Me.numWindSpeed.Name = "numWindSpeed"
         Me.numWindSpeed.Size = New System.Drawing.Size(99, 20)
         Me.numWindSpeed.TabIndex = 110
@@ -363,6 +369,8 @@ Partial Class FrmWMP_Entry
         'numSnowFallAmount
         '
         Me.numSnowFallAmount.Location = New System.Drawing.Point(257, 184)
+        Me.numSnowFallAmount.DecimalPlaces = 2
+        Me.numSnowFallAmount.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
         Me.numSnowFallAmount.Name = "numSnowFallAmount"
         Me.numSnowFallAmount.Size = New System.Drawing.Size(100, 20)
         Me.numSnowFallAmount.TabIndex = 108
@@ -505,6 +513,8 @@ Partial Class FrmWMP_Entry
         'numSnowDepth
         '
         Me.numSnowDepth.Location = New System.Drawing.Point(257, 146)
+        Me.numSnowDepth.DecimalPlaces = 2
+        Me.numSnowDepth.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
         Me.numSnowDepth.Name = "numSnowDepth"
         Me.numSnowDepth.Size = New System.Drawing.Size(100, 20)
         Me.numSnowDepth.TabIndex = 107
@@ -538,7 +548,6 @@ Partial Class FrmWMP_Entry
         Me.dtObservationDate.CustomFormat = "ddMMMMyyyy"
         Me.dtObservationDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtObservationDate.Location = New System.Drawing.Point(180, 56)
-        Me.dtObservationDate.MaxDate = New Date(2020, 1, 1, 0, 0, 0, 0)
         Me.dtObservationDate.MinDate = New Date(2014, 1, 1, 0, 0, 0, 0)
         Me.dtObservationDate.Name = "dtObservationDate"
         Me.dtObservationDate.Size = New System.Drawing.Size(178, 20)

@@ -29,7 +29,7 @@ Public Class FrmWMP_Entry
             OpenDataSet("WMP_DB_Management", "Select * from WMP_DB_Management", MDset)
             ' Only rows observed on or after two days before today are loaded. If today is day 10,
             ' rows from day 8 on appear. The # delimiters make it an Access date literal.
-            OpenDataSet(TableName, "Select * from " & TableName & " Where Observation_Date>=#" & DateAdd(DateInterval.Day, -2, Today.Date) & "#", MDset)
+            OpenDataSet(TableName, "Select * from " & TableName & " Where Observation_Date>=#" & Format(DateAdd(DateInterval.Day, -2, Today.Date), "yyyy-MM-dd") & "#", MDset)
 
             ' Each combo's items are the comma-separated ComboBox_Item of the matching
             ' WMP_DB_Management row. If that row is missing, (0) throws and the error reaches the
@@ -188,12 +188,7 @@ Public Class FrmWMP_Entry
                 If tlbState = ToolbarState.StateAdd And replaceData = False Then
                     DRow = DT.NewRow
 
-                    ' With no rows loaded the ID is 1; otherwise GetNextAutoNo supplies it.
-                    If DT.Rows.Count >= 1 Then
-                        DRow("id") = GetNextAutoNo(TableName, "ID", "")
-                    Else
-                        DRow("ID") = 1
-                    End If
+                    DRow("id") = GetNextAutoNo(TableName, "ID", "")
 
                     DRow("Entry_By") = User_ACodes
                     DRow("Entry_Date") = Date.Now
@@ -312,8 +307,8 @@ Public Class FrmWMP_Entry
 
     End Sub
     ''' <summary>
-    ''' Four of the numeric controls keep the default range of 0 to 100, and the temperatures allow
-    ''' -50 to 50. A stored value outside those ranges, or a null in any field except the two
+    ''' Four of the numeric controls allow 0 to 1000, and the temperatures -50 to 50, each with two
+    ''' decimals. A stored value outside those ranges, or a null in any field except the two
     ''' remarks, raises an exception. The fields after it are then left unfilled.
     ''' </summary>
     Private Sub FillRecords(ByRef RecordIndex As Long)

@@ -103,7 +103,7 @@ Public Class WMP
     Public Function MergeTables(tDset As DataSet, CountryName As String, Observation_Date As Date) As DataTable
         Try
             For Each dt As DataTable In tDset.Tables
-                If dt.Columns.Count >= 10 Then
+                If dt.Columns.Count >= 12 Then
                     For Each dr As DataRow In dt.Rows
                         ' Skips label rows whose first cell is part of "INSTRUMENT,DATE,ALERT
                         ' THRESHOLDS". An empty or null first cell also matches, so that row is

@@ -201,7 +201,13 @@ Namespace Global.System.Data.OleDb
     ''' <summary>Loads every sheet of a workbook into SQLite as ACE shows it: table "Name$" ('Name$' when the name has other than letters, digits and _).</summary>
     Friend NotInheritable Class ExcelSheets
         Shared Sub Load(db As SqliteConnection, path As String, hdr As Boolean)
-            Using fs As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            ' Read natively, as the SQLite files are: under MONO_IOMAP a FileStream takes every "\" for a separator.
+            Dim fs As New MemoryStream()
+            Using f As Stream = New Mono.Unix.UnixFileInfo(path).OpenRead()
+                f.CopyTo(fs)
+            End Using
+            fs.Position = 0
+            Using fs
                 Using rd As ExcelDataReader.IExcelDataReader = ExcelDataReader.ExcelReaderFactory.CreateReader(fs)
                     Do
                         Dim rows As New List(Of Object())

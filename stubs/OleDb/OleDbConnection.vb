@@ -75,6 +75,8 @@ Namespace Global.System.Data.OleDb
                 If Not Path.IsPathRooted(src) Then src = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, src)
                 src = Path.Combine(src, Database & ".db")
             End If
+            ' Mono's Directory.GetFiles names a file under a folder whose name holds the "\" as written.
+            If Not File.Exists(src) AndAlso File.Exists(DataSource) Then src = DataSource
             If Not File.Exists(src) Then Throw New InvalidOperationException("Could not find file '" & src & "'.")
             If ext.Contains("EXCEL") Then
                 Db = New SqliteConnection("Data Source=:memory:")
