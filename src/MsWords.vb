@@ -376,8 +376,8 @@ Module MsWords
                 Next
             End With
             For TColumns As Byte = 1 To WTable.Columns.Count
-                WTable.Cell(WTable.Rows.Count + 1, TColumns).Range.Font.Bold = True
-                WTable.Cell(WTable.Rows.Count + 1, TColumns).Shading.BackgroundPatternColor = Word.WdColor.wdColorGray125
+                WTable.Cell(WTable.Rows.Count, TColumns).Range.Font.Bold = True
+                WTable.Cell(WTable.Rows.Count, TColumns).Shading.BackgroundPatternColor = Word.WdColor.wdColorGray125
             Next
             WTable.Cell(2, 3).Merge(WTable.Cell(WTable.Rows.Count - 1, 3))
             WTable.Cell(2, 5).Merge(WTable.Cell(WTable.Rows.Count - 1, 5))
@@ -418,7 +418,7 @@ Module MsWords
 
             'Overall Outcome
             WTable = MyDoc.Tables(4)
-            ElementStartNumber = WTable.Rows.Count + 1
+            ElementStartNumber = WTable.Rows.Count
             Application.DoEvents()
             ' Updated minus original, to two decimals: vulnerability falling from 0.55 to 0.42
             ' prints "-0.13".
@@ -727,8 +727,8 @@ Module MsWords
                 Next
             End With
             For TColumns As Byte = 1 To WTable.Columns.Count
-                WTable.Cell(WTable.Rows.Count + 1, TColumns).Range.Font.Bold = True
-                WTable.Cell(WTable.Rows.Count + 1, TColumns).Shading.BackgroundPatternColor = Word.WdColor.wdColorGray125
+                WTable.Cell(WTable.Rows.Count, TColumns).Range.Font.Bold = True
+                WTable.Cell(WTable.Rows.Count, TColumns).Shading.BackgroundPatternColor = Word.WdColor.wdColorGray125
             Next
             WTable.Cell(2, 3).Merge(WTable.Cell(WTable.Rows.Count - 1, 3))
             WTable.Cell(2, 5).Merge(WTable.Cell(WTable.Rows.Count - 1, 5))
@@ -763,12 +763,12 @@ Module MsWords
 
 
             'Overall Outcome
-            WTable.Cell(WTable.Rows.Count + 1, 1).Range.Text = "Overall Outcome"
-            WTable.Cell(WTable.Rows.Count + 1, 1).Range.ParagraphFormat.Alignment = Word.WdParagraphAlignment.wdAlignParagraphRight
+            WTable.Cell(WTable.Rows.Count, 1).Range.Text = "Overall Outcome"
+            WTable.Cell(WTable.Rows.Count, 1).Range.ParagraphFormat.Alignment = Word.WdParagraphAlignment.wdAlignParagraphRight
 
             For TColumns As Byte = 1 To WTable.Columns.Count
-                WTable.Cell(WTable.Rows.Count + 1, TColumns).Range.Font.Bold = True
-                WTable.Cell(WTable.Rows.Count + 1, TColumns).Shading.BackgroundPatternColor = Word.WdColor.wdColorGray125
+                WTable.Cell(WTable.Rows.Count, TColumns).Range.Font.Bold = True
+                WTable.Cell(WTable.Rows.Count, TColumns).Shading.BackgroundPatternColor = Word.WdColor.wdColorGray125
             Next
 
             ' Gives UpdDset the same formulas as OrgDset so UpdatedRow is recomputed before the
@@ -778,7 +778,7 @@ Module MsWords
             UpdDset.Tables("settlement").Columns("mhz_Risk").Expression = OrgDset.Tables("settlement").Columns("mhz_Risk").Expression
 
             WTable = MyDoc.Tables(4)
-            ElementStartNumber = WTable.Rows.Count + 1
+            ElementStartNumber = WTable.Rows.Count
             Application.DoEvents()
             WTable.Cell(ElementStartNumber, 2).Range.Text = Format(UpdatedRow.Item("mhz_Vulnerability") - VillageAdmin.Item("mhz_Vulnerability"), "0.##")
             WTable.Cell(ElementStartNumber, 3).Range.Text = Format(UpdatedRow.Item("mhz_Risk") - VillageAdmin.Item("mhz_Risk"), "0.##")

@@ -1,0 +1,79 @@
+Imports DocumentFormat.OpenXml.Packaging
+Imports W = DocumentFormat.OpenXml.Wordprocessing
+
+<TestFixture> Public Class WordTests
+    Private Work As String = Path.Combine(Path.GetTempPath(), "caltetro-word")
+    Private Main As FrmMain
+
+    <SetUp> Public Sub SetUp()
+        Helpers.Reset()
+        FreshDatabase()
+        If Directory.Exists(Work) Then Directory.Delete(Work, True)
+        Directory.CreateDirectory(Path.Combine(Work, "profiles"))
+        Main = LogIn("admin", "admin123")
+        Import(Work, "", True)
+    End Sub
+
+    <TearDown> Public Sub TearDown()
+        CloseAllForms()
+    End Sub
+
+    <Test> Public Sub TheProfileOfASettlementHoldsItsValuesAndHasAPdfBesideIt()
+        MsWords.Export_Data_IntoWord(GeoDsetOrg, GeoDsetUpd, 110101, Path.Combine(Work, "profiles"), False, True)
+        Dim Docx As String() = Directory.GetFiles(Path.Combine(Work, "profiles"), "*.docx")
+        Assert.AreEqual(1, Docx.Length)
+        Assert.IsTrue(Path.GetFileName(Docx(0)).StartsWith("110101_Alpha Village_"))
+        CheckProfile(Docx(0), 110101)
+    End Sub
+
+    <Test> Public Sub VillageProfileWritesOneProfileForEachSelectedSettlement()
+        Dim Pick As New Timer With {.Interval = 50}
+        AddHandler Pick.Tick, Sub()
+                                  For Each Frm As FrmVlgSelection In Application.OpenForms.OfType(Of FrmVlgSelection).Where(Function(F) F.dgv.RowCount > 1).ToList()
+                                      Pick.Stop()
+                                      For Each Row As DataGridViewRow In Frm.dgv.Rows
+                                          Row.Selected = Not Row.IsNewRow AndAlso Row.Cells("DORVOMEX_ID").Value <> 110103
+                                      Next
+                                      Frm.btnOK.PerformClick()
+                                  Next
+                              End Sub
+        Pick.Start()
+        Paths.Enqueue(Path.Combine(Work, "profiles"))
+        ClickMenu(Main, "&Data", "Village Profile")
+        Assert.AreEqual("The reports has been prepared and stored at desired location.", Messages.Last())
+        Dim Docx As String() = Directory.GetFiles(Path.Combine(Work, "profiles"), "*.docx").OrderBy(Function(F) F).ToArray()
+        Assert.AreEqual(2, Docx.Length)
+        CheckProfile(Docx(0), 110101)
+        CheckProfile(Docx(1), 110102)
+    End Sub
+
+    ' The tables of the profile hold the settlement's values from GeoDsetOrg and GeoDsetUpd, and the PDF lies beside it.
+    Private Sub CheckProfile(ByVal Docx As String, ByVal ID As Integer)
+        Dim Org As DataRow = GeoDsetOrg.Tables("settlement").Select("dorvomex_id=" & ID)(0)
+        Dim Upd As DataRow = GeoDsetUpd.Tables("settlement").Select("dorvomex_id=" & ID)(0)
+        Using Doc As WordprocessingDocument = WordprocessingDocument.Open(Docx, False)
+            Dim Body As W.Body = Doc.MainDocumentPart.Document.Body
+            Dim Tables As List(Of W.Table) = Body.Elements(Of W.Table)().ToList()
+            Dim Cells = Function(T As Integer, R As Integer) Tables(T - 1).Elements(Of W.TableRow)().ElementAt(R - 1).Elements(Of W.TableCell)().Select(Function(C) C.InnerText).ToList()
+            Dim RowCount = Function(T As Integer) Tables(T - 1).Elements(Of W.TableRow)().Count()
+            StringAssert.StartsWith(Org("stlmnt_n_en") & ID & ", ", Body.Elements(Of W.Paragraph)().First().InnerText)
+            Assert.AreEqual(CStr(Org("Total_Population")), Cells(1, 3)(1))
+            Assert.AreEqual(CStr(Org("Total_Household")), Cells(1, 8)(3))
+            ' Hazard exposure: the zones of the activity zone, then those of the living zones.
+            Dim Zones As List(Of String) = GeoDsetOrg.Tables("AZ_PhyExp").Select("DORVOMEX_ID=" & ID).Select(Function(R) CStr(R("hzdz_id"))).Concat(GeoDsetOrg.Tables("LZ_Exposure").Select("DORVOMEX_ID=" & ID).Select(Function(R) CStr(R("LZ_HZ_ID")))).ToList()
+            Dim Written As List(Of String) = Enumerable.Range(3, RowCount(2) - 2).Select(Function(R) Cells(2, R)).Where(Function(C) C.Count = 5).Select(Function(C) C(1)).ToList()
+            CollectionAssert.AreEquivalent(Zones, Written)
+            ' The last row of table 3 is the multi-hazard one, shaded.
+            Dim Last As Integer = RowCount(3)
+            Assert.AreEqual({"Multi Hazard", Format(Org("mhz_exposure"), "0.####"), Format(Org("Susceptibility"), "0.##"), Format(Org("mhz_Coping_Capacity"), "0.##"), Format(Org("Adaptive_Capacity"), "0.##"), Format(Org("mhz_Vulnerability"), "0.##"), Format(Org("mhz_Risk"), "0.####")}, Cells(3, Last))
+            Assert.AreEqual(7, Tables(2).Elements(Of W.TableRow)().Last().Descendants(Of W.Shading)().Count())
+            ' The last row of table 4 holds the overall change.
+            Last = RowCount(4)
+            Assert.AreEqual({"", Format(Upd("mhz_Vulnerability") - Org("mhz_Vulnerability"), "0.##"), Format(Upd("mhz_Risk") - Org("mhz_Risk"), "0.##")}, Cells(4, Last))
+            Assert.AreNotEqual("0", Cells(4, Last)(2))
+        End Using
+        Dim Pdf As String = File.ReadAllText(Path.ChangeExtension(Docx, ".pdf"))
+        StringAssert.StartsWith("%PDF", Pdf)
+        StringAssert.Contains("(" & Org("stlmnt_n_en") & ") Tj", Pdf)
+    End Sub
+End Class
