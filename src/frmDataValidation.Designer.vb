@@ -187,6 +187,7 @@ Partial Class frmDataValidation
         '
         'btnNext
         '
+        Me.btnNext.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnNext.Location = New System.Drawing.Point(1212, 4)
         Me.btnNext.Name = "btnNext"
         Me.btnNext.Size = New System.Drawing.Size(69, 24)

@@ -193,6 +193,8 @@ Public Class frmDataValidation
         dv.RowFilter = ""
         Application.DoEvents()
 
+        ' The grid looks columns up by their exact name under Mono, so take the table's spelling.
+        UniqueField = DsetValidation.Tables(dgvDataValidation.Tag).Columns(UniqueField).ColumnName
         ValidateData(UniqueField)
 
 
@@ -541,7 +543,7 @@ Public Class frmDataValidation
                                 End If
                             End If
                             If CheckForDuplicate = True Then
-                                AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                                CheckForDuplicate = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                             End If
                         End If
                     End If

@@ -71,6 +71,16 @@ Namespace ADGV
             MyBase.OnColumnAdded(e)
         End Sub
 
+        ' A new data source starts unfiltered: the filters kept so far name the old source's columns.
+        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+            MyBase.OnDataSourceChanged(e)
+            If mFilters.Count > 0 Then
+                mFilters.Clear()
+                mChecked.Clear()
+                UpdateFilterString()
+            End If
+        End Sub
+
         ' Draws the menu arrow on each column header; blue when the column is filtered.
         Protected Overrides Sub OnCellPainting(ByVal e As DataGridViewCellPaintingEventArgs)
             MyBase.OnCellPainting(e)

@@ -49,6 +49,15 @@ Public Module Helpers
         Next
     End Sub
 
+    ''' <summary>A fresh database, an empty work folder and the administrator logged in.</summary>
+    Public Function Begin(ByVal Work As String) As FrmMain
+        Reset()
+        FreshDatabase()
+        If Directory.Exists(Work) Then Directory.Delete(Work, True)
+        Directory.CreateDirectory(Work)
+        Return LogIn("admin", "admin123")
+    End Function
+
     ''' <summary>Makes the test geodatabase from the text files under Data, in the folder given.</summary>
     Public Function MakeGdb(ByVal Folder As String, Optional ByVal Options As String = "") As String
         Dim Gdb As String = Path.Combine(Folder, "test.gdb")

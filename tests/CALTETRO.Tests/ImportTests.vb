@@ -2,11 +2,7 @@
     Private Work As String = Path.Combine(Path.GetTempPath(), "caltetro-import")
 
     <SetUp> Public Sub SetUp()
-        Helpers.Reset()
-        FreshDatabase()
-        If Directory.Exists(Work) Then Directory.Delete(Work, True)
-        Directory.CreateDirectory(Work)
-        LogIn("admin", "admin123")
+        Begin(Work)
     End Sub
 
     <TearDown> Public Sub TearDown()

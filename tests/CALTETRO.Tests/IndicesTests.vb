@@ -5,11 +5,7 @@ Imports System.Reflection
     Private Main As FrmMain
 
     <SetUp> Public Sub SetUp()
-        Helpers.Reset()
-        FreshDatabase()
-        If Directory.Exists(Work) Then Directory.Delete(Work, True)
-        Directory.CreateDirectory(Work)
-        Main = LogIn("admin", "admin123")
+        Main = Begin(Work)
         Import(Work, "", False)
         Answer = Function(Text) If(Text.StartsWith("Do you want to load hazard zone"), DialogResult.Yes, DialogResult.OK)
     End Sub

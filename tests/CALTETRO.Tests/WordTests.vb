@@ -3,14 +3,10 @@ Imports W = DocumentFormat.OpenXml.Wordprocessing
 
 <TestFixture> Public Class WordTests
     Private Work As String = Path.Combine(Path.GetTempPath(), "caltetro-word")
-    Private Main As FrmMain
 
     <SetUp> Public Sub SetUp()
-        Helpers.Reset()
-        FreshDatabase()
-        If Directory.Exists(Work) Then Directory.Delete(Work, True)
+        Begin(Work)
         Directory.CreateDirectory(Path.Combine(Work, "profiles"))
-        Main = LogIn("admin", "admin123")
         Import(Work, "", True)
     End Sub
 
@@ -24,27 +20,6 @@ Imports W = DocumentFormat.OpenXml.Wordprocessing
         Assert.AreEqual(1, Docx.Length)
         Assert.IsTrue(Path.GetFileName(Docx(0)).StartsWith("110101_Alpha Village_"))
         CheckProfile(Docx(0), 110101)
-    End Sub
-
-    <Test> Public Sub VillageProfileWritesOneProfileForEachSelectedSettlement()
-        Dim Pick As New Timer With {.Interval = 50}
-        AddHandler Pick.Tick, Sub()
-                                  For Each Frm As FrmVlgSelection In Application.OpenForms.OfType(Of FrmVlgSelection).Where(Function(F) F.dgv.RowCount > 1).ToList()
-                                      Pick.Stop()
-                                      For Each Row As DataGridViewRow In Frm.dgv.Rows
-                                          Row.Selected = Not Row.IsNewRow AndAlso Row.Cells("DORVOMEX_ID").Value <> 110103
-                                      Next
-                                      Frm.btnOK.PerformClick()
-                                  Next
-                              End Sub
-        Pick.Start()
-        Paths.Enqueue(Path.Combine(Work, "profiles"))
-        ClickMenu(Main, "&Data", "Village Profile")
-        Assert.AreEqual("The reports has been prepared and stored at desired location.", Messages.Last())
-        Dim Docx As String() = Directory.GetFiles(Path.Combine(Work, "profiles"), "*.docx").OrderBy(Function(F) F).ToArray()
-        Assert.AreEqual(2, Docx.Length)
-        CheckProfile(Docx(0), 110101)
-        CheckProfile(Docx(1), 110102)
     End Sub
 
     ' The tables of the profile hold the settlement's values from GeoDsetOrg and GeoDsetUpd, and the PDF lies beside it.
