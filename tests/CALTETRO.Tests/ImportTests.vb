@@ -33,6 +33,15 @@
         Assert.AreEqual(Risk, GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk"))
         Assert.AreEqual(4, GeoDsetOrg.Tables("living_zone").Rows.Count)
         Assert.AreEqual(3, GeoDsetOrg.Tables("Analysis").Rows.Count)
+
+        ' Given on the command line, as FrmReg takes it, the file opens at the next login.
+        Application.OpenForms.OfType(Of FrmMain).Single().ProcLogOff()
+        GeoDsetOrg = New DataSet
+        DirecFileOpenMode = True
+        DirectOpenFilePath = File
+        LogIn("admin", "admin123")
+        Assert.AreEqual(Risk, GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk"))
+        Assert.AreEqual(File, GeoDsetPath)
     End Sub
 
     <Test> Public Sub MissingExposureTablesAreOfferedForCalculation()
