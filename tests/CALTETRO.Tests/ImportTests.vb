@@ -53,6 +53,20 @@
         Assert.IsTrue(Messages.Last().StartsWith("CALTETRO data file has been stored"), String.Join(vbLf, Messages))
     End Sub
 
+    <Test> Public Sub AServerBaseImportTakesTheDomainsAndAddsMissingColumns()
+        AppType = AppTypes.Server_Base
+        Answer = Function(Text) If(Text.EndsWith("Do you want to create?"), DialogResult.Yes, DialogResult.OK)
+        Try
+            Import(Work, "", True)
+        Finally
+            AppType = AppTypes.Client_Base
+        End Try
+        Assert.AreEqual({"Yes", "No", "Unknown"}, OpenDataTable("T", "Select Display from SafeHaven_Master order by NCode").Rows.Cast(Of DataRow).Select(Function(R) R(0)).ToArray())
+        Assert.IsTrue(Messages.Contains("The 'SHAPE' field does not exist in settlement source database. Do you want to create?"))
+        Assert.IsTrue(OpenDataTable("T", "Select * from settlement").Columns.Contains("SHAPE"))
+        Assert.IsTrue(Messages.Last().StartsWith("CALTETRO data file has been stored"))
+    End Sub
+
     <Test> Public Sub AWrongPasswordDoesNotOpenTheFile()
         Dim File As String = Path.Combine(Work, "x.caltetro")
         Dim DSet As New DataSet

@@ -35,3 +35,17 @@ add hazard_zone MULTIPOLYGON
 add LZ_Exposure MULTIPOLYGON
 add Infrastructure POINT
 [ "$2" = --no-exposure ] || add Infra_exposure POINT
+
+# The coded-value domain safe_haven (1 Yes, 2 No, 3 Unknown), which the Server_Base import
+# copies into SafeHaven_Master. GDAL carries a domain over from a GeoPackage field constraint.
+gpkg="$out.gpkg"
+rm -f "$gpkg"
+ogr2ogr -f GPKG "$gpkg" "$dir/Domains.csv" -nln Domains
+sqlite3 "$gpkg" "CREATE TABLE gpkg_data_columns (table_name TEXT NOT NULL, column_name TEXT NOT NULL, name TEXT, title TEXT, description TEXT, mime_type TEXT, constraint_name TEXT, CONSTRAINT pk_gdc PRIMARY KEY (table_name, column_name), CONSTRAINT gdc_tn UNIQUE (table_name, name));
+CREATE TABLE gpkg_data_column_constraints (constraint_name TEXT NOT NULL, constraint_type TEXT NOT NULL, value TEXT, min NUMERIC, min_is_inclusive BOOLEAN, max NUMERIC, max_is_inclusive BOOLEAN, description TEXT, CONSTRAINT gdcc_ntv UNIQUE (constraint_name, constraint_type, value));
+CREATE TABLE IF NOT EXISTS gpkg_extensions (table_name TEXT, column_name TEXT, extension_name TEXT NOT NULL, definition TEXT NOT NULL, scope TEXT NOT NULL, CONSTRAINT ge_tce UNIQUE (table_name, column_name, extension_name));
+INSERT INTO gpkg_extensions VALUES ('gpkg_data_columns', NULL, 'gpkg_schema', 'http://www.geopackage.org/spec121/#extension_schema', 'read-write'), ('gpkg_data_column_constraints', NULL, 'gpkg_schema', 'http://www.geopackage.org/spec121/#extension_schema', 'read-write');
+INSERT INTO gpkg_data_columns (table_name, column_name, constraint_name) VALUES ('Domains', 'safe_haven', 'safe_haven');
+INSERT INTO gpkg_data_column_constraints (constraint_name, constraint_type, value, description) VALUES ('safe_haven', 'enum', '1', 'Yes'), ('safe_haven', 'enum', '2', 'No'), ('safe_haven', 'enum', '3', 'Unknown');"
+ogr2ogr -f OpenFileGDB -update "$out" "$gpkg" Domains
+rm -f "$gpkg"
