@@ -103,14 +103,17 @@ Module Backup_Restore
     Public Sub restore(ByVal dat As Date, Optional ByVal Encrypt As Boolean = False, Optional ByVal key As String = "")
         Dim tableName As String
         Try
-
+            ' The folder that BackUp writes for that date: day-month-year, padded as in TableBackup.
+            Dir = Dest & "\Backup\" & Format(dat.Day, "00") & "-" & Format(dat.Month, "00") & "-" & dat.Year
+            ' The schema must be read before the data; otherwise ReadXml infers the columns.
+            DBNewDS.Reset()
+            DBNewDS.ReadXmlSchema(Dir + "/ZENLETRA_BackUp.hxsd")
+            DBNewDS.ReadXml(Dir + "/ZENLETRA_BackUp.hxml")
         Catch ex As Exception
             MessageBox.Show("No Restore folder on " & dat & " in your " & Dest & " Folder")
             Exit Sub
         End Try
 
-        ' The folder that BackUp writes for that date: day-month-year, padded as in TableBackup.
-        Dir = Dest & "\Backup\" & Format(dat.Day, "00") & "-" & Format(dat.Month, "00") & "-" & dat.Year
         ConOpen()
 
         Dim tableSchema = New OleDb.OleDbSchemaGuid
@@ -118,9 +121,6 @@ Module Backup_Restore
 
         tablesTable = DBConn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
 
-        ' The schema must be read before the data; otherwise ReadXml infers the columns.
-        DBNewDS.ReadXmlSchema(Dir + "/ZENLETRA_BackUp.hxsd")
-        DBNewDS.ReadXml(Dir + "/ZENLETRA_BackUp.hxml")
 
         DBDataSet.Clear()
         ' Rows loaded by ReadXml are in the Added state, and Merge keeps that state, so Update

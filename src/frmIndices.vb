@@ -651,9 +651,9 @@ Public Class frmIndices
                                 End If
 
 
-                                If VisibleAllColumns = False Then objColumn.Visible = rw("VisibleField")
                                 ' A null VisibleField is stored back as True.
                                 If rw("VisibleField") Is DBNull.Value Then rw("VisibleField") = True
+                                If VisibleAllColumns = False Then objColumn.Visible = rw("VisibleField")
                                 objColumn.Visible = rw("VisibleField")
 
                                 If rw("DataType") = "System.Double" Or rw("DataType") = "Double" Then

@@ -17,7 +17,7 @@ Namespace Esri.FileGDB
 
         <DllImport(GdalLib)> Friend Sub GDALAllRegister()
         End Sub
-        <DllImport(GdalLib)> Friend Function GDALOpenEx(path As String, flags As Integer, drivers As IntPtr, options As IntPtr, siblings As IntPtr) As IntPtr
+        <DllImport(GdalLib)> Friend Function GDALOpenEx(path As String, flags As Integer, drivers As String(), options As IntPtr, siblings As IntPtr) As IntPtr
         End Function
         <DllImport(GdalLib)> Friend Function GDALDatasetGetLayerByName(ds As IntPtr, name As String) As IntPtr
         End Function

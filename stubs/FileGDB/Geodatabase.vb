@@ -9,13 +9,14 @@ Namespace Esri.FileGDB
         End Sub
 
         ''' <summary>
-        ''' Opens the .gdb folder for reading and writing. A backslash in the path is a folder
+        ''' Opens the .gdb folder for reading and writing, through the OpenFileGDB driver only, so
+        ''' that another folder GDAL could read is refused. A backslash in the path is a folder
         ''' separator, as on Windows (MONO_IOMAP does not reach GDAL).
         ''' </summary>
         Public Shared Function Open(path As String) As Geodatabase
             GDALAllRegister()
             CPLErrorReset()
-            Dim ds As IntPtr = GDALOpenEx(path.Replace("\"c, "/"c), GDAL_OF_VECTOR Or GDAL_OF_UPDATE, IntPtr.Zero, IntPtr.Zero, IntPtr.Zero)
+            Dim ds As IntPtr = GDALOpenEx(path.Replace("\"c, "/"c), GDAL_OF_VECTOR Or GDAL_OF_UPDATE, {"OpenFileGDB", Nothing}, IntPtr.Zero, IntPtr.Zero)
             If ds = IntPtr.Zero Then Throw Failure("The geodatabase could not be opened: " & path, E_FAIL)
             Return New Geodatabase(ds)
         End Function

@@ -37,6 +37,13 @@
         Assert.AreEqual(2, WMP.Rows.Count, String.Join("|", Messages))
         Assert.AreEqual(New Object() {"AF-1_20240305", #3/5/2024#, 12.5}, WMP.Rows(0).ItemArray)
         Assert.AreEqual(New Object() {"AF-2_20240306", #3/6/2024#, 0.0}, WMP.Rows(1).ItemArray)
+
+        ' A second restore reads only its own backup: here there is none.
+        Messages.Clear()
+        Paths.Enqueue(Directory.CreateDirectory(Path.Combine(Folder, "Empty")).FullName)
+        ClickMenu(Main, "&File", "Restore")
+        Assert.AreEqual({"No Restore folder on " & Today & " in your " & Path.Combine(Folder, "Empty") & " Folder"}, Messages)
+        Assert.AreEqual(2, OpenDataTable("T", "Select * from WMP").Rows.Count)
     End Sub
 
     <Test> Public Sub GooglesEncodedPolylineDecodesToItsPoints()

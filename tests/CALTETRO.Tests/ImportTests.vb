@@ -33,16 +33,30 @@
         Assert.AreEqual(Risk, GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk"))
         Assert.AreEqual(4, GeoDsetOrg.Tables("living_zone").Rows.Count)
         Assert.AreEqual(3, GeoDsetOrg.Tables("Analysis").Rows.Count)
+        Dim Columns As String() = IndicesColumns()
 
         ' Given on the command line, as FrmReg takes it, the file opens at the next login.
         Application.OpenForms.OfType(Of FrmMain).Single().ProcLogOff()
         GeoDsetOrg = New DataSet
         DirecFileOpenMode = True
         DirectOpenFilePath = File
+        ' As in a new run, which has not loaded frmDBSelection.
+        VisibleAllColumns = False
         LogIn("admin", "admin123")
+        Assert.AreEqual(Columns, IndicesColumns())
         Assert.AreEqual(Risk, GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk"))
         Assert.AreEqual(File, GeoDsetPath)
     End Sub
+
+    ''' <summary>The columns of each grid of Data > Indices and the messages it shows; it is then closed.</summary>
+    Private Function IndicesColumns() As String()
+        Messages.Clear()
+        Dim Main As FrmMain = Application.OpenForms.OfType(Of FrmMain).Single()
+        ClickMenu(Main, "&Data", "Indices")
+        Dim Frm As frmIndices = Main.MdiChildren.OfType(Of frmIndices).Single()
+        IndicesColumns = {Frm.dgvVC, Frm.dgvAZ, Frm.dgvLZ, Frm.dgvInf}.SelectMany(Function(G) G.Columns.Cast(Of DataGridViewColumn).Select(Function(C) G.Name & "." & C.Name)).Concat(Messages).ToArray()
+        Frm.Close()
+    End Function
 
     <Test> Public Sub MissingExposureTablesAreOfferedForCalculation()
         Answer = Function(Text) If(Text.StartsWith("Physical exposure"), DialogResult.Yes, DialogResult.OK)
