@@ -51,7 +51,8 @@ Public Class FrmMain
 
     Private Sub TS_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim Child As Object = Me.ActiveMdiChild
-        If Child IsNot Nothing Then Child.procActiveFrmTransaction(CType(sender, ToolStripItem).Tag)
+        ' A child without toolbar handling (Change Password, Indices, ...) is left alone.
+        If Child IsNot Nothing AndAlso Child.GetType.GetMethod("procActiveFrmTransaction") IsNot Nothing Then Child.procActiveFrmTransaction(CType(sender, ToolStripItem).Tag)
     End Sub
 
     Private Function DataLoaded(ByVal DSet As DataSet) As Boolean

@@ -14,7 +14,7 @@ Public Class FrmUserManagementNew
 
     Dim FrmMeMdi As FrmMain
     Private Sub FrmUserManagementNew_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
-        SetToolBarStatus(Me, tlbState)
+        SetToolBarStatus(Me, tlbState, TableName)
     End Sub
 
     Public Sub FillGride()
@@ -379,6 +379,9 @@ Public Class FrmUserManagementNew
     Sub procSearch()
         Dim frm As Form = FrmSearchGeneral
         frm.ShowDialog() : frm.Close()
+        Dim Found As DataRow = CType(frm, FrmSearchGeneral).SelectedRow
+        If Found Is Nothing Then Exit Sub
+        CurRow = DT.Rows.IndexOf(Found) : FillRecords(CurRow)
         tlbState = ToolbarState.StateView
         SetToolBarStatus(Me, tlbState)
     End Sub

@@ -17,7 +17,7 @@ Public Class FrmWMP_Entry
     Dim FrmMeMdi As FrmMain
 
     Private Sub FrmUserManagementNew_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
-        SetToolBarStatus(Me, tlbState, "")
+        SetToolBarStatus(Me, tlbState, TableName)
     End Sub
 
     Sub FillGride()
@@ -466,7 +466,10 @@ Public Class FrmWMP_Entry
         With FrmSearchGeneral
             .ShowDialog()
             .Close()
+            If .SelectedRow Is Nothing Then Exit Sub
+            CurRow = DT.Rows.IndexOf(.SelectedRow)
         End With
+        Call FillRecords(CurRow)
         tlbState = ToolbarState.StateView
         SetToolBarStatus(Me, tlbState, "")
     End Sub

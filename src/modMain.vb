@@ -10,6 +10,8 @@ Module modMain
     Public IsLatLongRequired As Boolean
     Public DirecFileOpenMode As Boolean
     Public DirectOpenFilePath As String
+    ' The table of the form that set the toolbar last, which FrmSearchGeneral searches.
+    Public SearchTableName As String
 
     Public Enum AppTypes
         Client_Base
@@ -30,6 +32,7 @@ Module modMain
     Public Sub SetToolBarStatus(ByVal Frm As Form, ByVal State As ToolbarState, Optional ByVal TableName As String = "")
         Dim Main As FrmMain = TryCast(Frm.MdiParent, FrmMain)
         If Main Is Nothing Then Exit Sub
+        If TableName <> "" Then SearchTableName = TableName
         Dim Rights As DataRow = MDset.Tables("User_Master").Select("User_NCode=" & User_NCodes)(0)
         Dim Editing As Boolean = State = ToolbarState.StateAdd Or State = ToolbarState.Stateedit
         Dim Viewing As Boolean = State = ToolbarState.StateView Or State = ToolbarState.StateNavigate

@@ -10,11 +10,14 @@ Public Module Helpers
     Public Answer As Func(Of String, DialogResult) = Function(Text) DialogResult.OK
     ' The paths that the next file and folder dialogs return, in turn; when none is left they are cancelled.
     Public Paths As New Queue(Of String)
+    ' What the next Search dialog (FrmSearchGeneral) is given to do; it is used once.
+    Public Searching As Action(Of FrmSearchGeneral)
     Private WithEvents Watch As New Timer With {.Interval = 50}
 
     Public Sub Reset()
         Messages.Clear()
         Paths.Clear()
+        Searching = Nothing
         Answer = Function(Text) DialogResult.OK
         ' FrmReg takes the first command-line argument as a file to open; here it is the runner's.
         DirecFileOpenMode = False
@@ -34,6 +37,10 @@ Public Module Helpers
                 Dim Text As String = Frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
                 Messages.Add(Text)
                 Frm.DialogResult = Answer(Text)
+            ElseIf TypeOf Frm Is FrmSearchGeneral AndAlso Frm.Visible AndAlso Searching IsNot Nothing Then
+                Dim Act As Action(Of FrmSearchGeneral) = Searching
+                Searching = Nothing
+                Act(Frm)
             ElseIf Frm.GetType().Name = "DialogForm" AndAlso Frm.Visible Then
                 Dim Dialog As Object = Frm.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
                 If Paths.Count = 0 Then

@@ -76,6 +76,44 @@
         Assert.IsNotNull(LogIn("admin", "secret9"))
     End Sub
 
+    <Test> Public Sub FindShowsTheChosenUserAndCancelLeavesTheFormAsItWas()
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        AddUser(Main, "field1", "pass123")
+        AddUser(Main, "field2", "pass456")
+        Dim Frm As FrmUserManagementNew = Main.ActiveMdiChild
+        Main.TS.Items("Cancel").PerformClick()
+        Searching = Sub(S) S.CmbCancel.PerformClick()
+        Main.TS.Items("Find").PerformClick()
+        Assert.IsFalse(Main.TS.Items("Edit").Enabled Or Main.TS.Items("Delete").Enabled)
+
+        Dim Listed(1) As Integer
+        Searching = Sub(S)
+                        S.CmbViewAll.PerformClick()
+                        Listed(0) = S.DGV.Rows.Count
+                        S.CmbClass.Text = "User_ACode"
+                        S.TxtFirstName.Text = "FIELD2"
+                        S.CmbSearch.PerformClick()
+                        Listed(1) = S.DGV.Rows.Count
+                        S.CmbOK.PerformClick()
+                    End Sub
+        Main.TS.Items("Find").PerformClick()
+        Assert.AreEqual({3, 1}, Listed)
+        Assert.AreEqual("field2", Frm.TxtUserID.Text)
+        Main.TS.Items("Edit").PerformClick()
+        Frm.TxtName.Text = "Second Officer"
+        Main.TS.Items("Save").PerformClick()
+        Dim Names As DataTable = OpenDataTable("T", "Select User_Name from User_Master order by User_NCode")
+        Assert.AreEqual({"Field Officer", "Second Officer"}, {Names.Rows(1)(0), Names.Rows(2)(0)})
+    End Sub
+
+    <Test> Public Sub TheToolbarLeavesAChildWithoutToolbarHandlingAlone()
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        OpenUsers(Main)
+        ClickMenu(Main, "&Users", "Change Password")
+        Main.TS.Items("AddNew").PerformClick()
+        Assert.IsInstanceOf(Of FrmChangePassWord)(Main.ActiveMdiChild)
+    End Sub
+
     <Test> Public Sub ADeletedUserCanNoLongerLogIn()
         Dim Main As FrmMain = LogIn("admin", "admin123")
         AddUser(Main, "field1", "pass123")

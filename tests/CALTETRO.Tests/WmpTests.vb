@@ -61,6 +61,7 @@ Imports DocumentFormat.OpenXml.Spreadsheet
     End Function
 
     <Test> Public Sub AnEntryIsSavedAndReadBack()
+        ExecuteQuery("INSERT INTO WMP (Global_ID, dorvomex_id, Observation_Date) VALUES ('AF0101002_1', 'AF0101002', #" & Today.ToString("yyyy-MM-dd") & "#)")
         Dim Main As FrmMain = LogIn("admin", "admin123")
         ClickMenu(Main, "&Weather", "WMP Entry")
         Dim Frm As FrmWMP_Entry = Main.MdiChildren.OfType(Of FrmWMP_Entry).Single()
@@ -81,14 +82,23 @@ Imports DocumentFormat.OpenXml.Spreadsheet
 
         ClickMenu(Main, "&Weather", "WMP Entry")
         Frm = Main.MdiChildren.OfType(Of FrmWMP_Entry).Single()
-        Main.TS.Items("Navigate").PerformClick()
+        Dim Found As Integer
+        Searching = Sub(S)
+                        S.CmbClass.Text = "dorvomex_id"
+                        S.TxtFirstName.Text = "AF0101001"
+                        S.CmbSearch.PerformClick()
+                        Found = S.DGV.Rows.Count
+                        S.CmbOK.PerformClick()
+                    End Sub
+        Main.TS.Items("Find").PerformClick()
+        Assert.AreEqual(1, Found)
         Assert.AreEqual("AF0101001", Frm.cmbDORVOMEX_ID.SelectedValue)
         Assert.AreEqual(Today, Frm.dtObservationDate.Value.Date)
         Assert.AreEqual("Yes", Frm.cmbAvalancheOccur.Text)
         Assert.AreEqual(150.5D, Frm.numSnowDepth.Value)
         Assert.AreEqual(3.5D, Frm.numWindSpeed.Value)
         Assert.AreEqual(-12.5D, Frm.numMinTemp.Value)
-        Assert.AreEqual("AF0101001_" & Today.ToString("yyyyMMdd"), OpenDataTable("T", "Select * from WMP").Rows(0)("Global_ID"))
+        Assert.AreEqual("AF0101001_" & Today.ToString("yyyyMMdd"), OpenDataTable("T", "Select * from WMP where dorvomex_id='AF0101001'").Rows(0)("Global_ID"))
     End Sub
 
     <Test> Public Sub TheServiceImportsAWorkbookFromItsFolderAndUploadsIt()
