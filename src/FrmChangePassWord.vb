@@ -82,7 +82,7 @@ Public Class FrmChangePassWord
                 MsgBox(ErrPro.GetError(TxtConfPW), MsgBoxStyle.Critical)
                 TxtConfPW.Focus()
                 Return False
-            ElseIf MyDR(0).Item("Passwords").ToString <> TxtCurrentPW.Text Then
+            ElseIf MDset.Tables(TableName).Select("Passwords='" & TxtNewPW.Text.Trim.Replace("'", "''") & "' AND User_NCode<>" & .Item("User_NCode")).Length >= 1 Then
                 ErrPro.SetError(TxtNewPW, "New Password already use by another user")
                 MsgBox(ErrPro.GetError(TxtNewPW), MsgBoxStyle.Critical)
                 TxtNewPW.Focus()
@@ -149,7 +149,7 @@ Public Class FrmChangePassWord
     End Sub
 
     Private Function GetCodeByValue(ByVal TableName As String, ByVal CodeColumnName As String, _
-   ByVal SqlCri As String) As Long
+   ByVal SqlCri As String) As Object
         Dim MyDR() As DataRow
         MyDR = MDset.Tables(TableName).Select(SqlCri)
         Return MyDR(0).Item(CodeColumnName)

@@ -106,15 +106,19 @@ Public Class FrmReg
     End Sub
     Private Function SetAutorunMode() As Boolean
 
-        If My.Computer.Registry.ClassesRoot.CreateSubKey(".JCMP").GetValue("CMP") Is Nothing Then
-            My.Computer.Registry.ClassesRoot.CreateSubKey(".JCMP").SetValue("CMP", "JCMP", RegistryValueKind.String)
-        End If
-        If My.Computer.Registry.ClassesRoot.CreateSubKey("JCMP\shell\open\command").GetValue("CMP") Is Nothing Then
-            My.Computer.Registry.ClassesRoot.CreateSubKey("JCMP\shell\open\command").SetValue("CMP", Application.ExecutablePath & " ""%l"" ", RegistryValueKind.String)
-        End If
-        If My.Computer.Registry.ClassesRoot.CreateSubKey("JCMP\shell\open\command").GetValue("CMP") <> Application.ExecutablePath & " ""%l"" " Then
-            My.Computer.Registry.ClassesRoot.CreateSubKey("JCMP\shell\open\command").SetValue("CMP", Application.ExecutablePath & " ""%l"" ", RegistryValueKind.String)
-        End If
+        Using Ext As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey(".JCMP")
+            If Ext.GetValue("") Is Nothing Then
+                Ext.SetValue("", "JCMP", RegistryValueKind.String)
+            End If
+        End Using
+        Using Cmd As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("JCMP\shell\open\command")
+            If Cmd.GetValue("") Is Nothing Then
+                Cmd.SetValue("", Application.ExecutablePath & " ""%l"" ", RegistryValueKind.String)
+            End If
+            If Cmd.GetValue("") <> Application.ExecutablePath & " ""%l"" " Then
+                Cmd.SetValue("", Application.ExecutablePath & " ""%l"" ", RegistryValueKind.String)
+            End If
+        End Using
         If My.Application.CommandLineArgs.Count > 0 Then
             DirecFileOpenMode = True
             DirectOpenFilePath = My.Application.CommandLineArgs(0)

@@ -105,7 +105,7 @@ Public Class FrmSideBar
         End With
     End Sub
 
-    Private Sub DGV_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DGV_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellDoubleClick
         FillInformationDetails()
     End Sub
 

@@ -537,6 +537,7 @@ Partial Class FrmUserManagementNew
         Me.TxtPW.Location = New System.Drawing.Point(293, 66)
         Me.TxtPW.MaxLength = 10
         Me.TxtPW.Name = "TxtPW"
+        Me.TxtPW.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.TxtPW.Size = New System.Drawing.Size(76, 22)
         Me.TxtPW.TabIndex = 2
         '

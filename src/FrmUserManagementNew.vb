@@ -260,7 +260,7 @@ Public Class FrmUserManagementNew
             End If
             CmbUserManagement.Text = DRow.Item("User_Management")
             CmbActiveFlag.Text = DRow.Item("ActiveFlag")
-            If IsDBNull(DRow.Item("Remarks")) = False Then TxtRemarks.Text = DRow.Item("Remarks")
+            If IsDBNull(DRow.Item("Remarks")) = False Then TxtRemarks.Text = DRow.Item("Remarks") Else TxtRemarks.Text = ""
 
             CmbUserManagement.Text = DRow.Item("User_Management")
             CmbAddNew.Text = DRow.Item("EntAddNew")

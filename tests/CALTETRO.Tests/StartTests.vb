@@ -16,4 +16,14 @@
         Assert.IsTrue(Frm.Visible)
         Frm.Close()
     End Sub
+
+    <Test> Public Sub TheProjectFileTypeOpensWithTheProgram()
+        Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(".JCMP", False)
+        Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree("JCMP", False)
+        Dim Frm As New FrmReg
+        Frm.Show()
+        Frm.Close()
+        Assert.AreEqual("JCMP", Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(".JCMP").GetValue(""))
+        Assert.AreEqual(Application.ExecutablePath & " ""%l"" ", Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("JCMP\shell\open\command").GetValue(""))
+    End Sub
 End Class

@@ -127,4 +127,29 @@
         Main.ProcLogOff()
         Assert.IsNull(LogIn("field1", "pass123"))
     End Sub
+
+    <Test> Public Sub AShownUserKeepsThePasswordMasked()
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        AddUser(Main, "field1", "pass123")
+        Dim Frm As FrmUserManagementNew = Main.ActiveMdiChild
+        Main.TS.Items("Navigate").PerformClick()
+        Main.TS.Items("Next").PerformClick()
+        Assert.AreEqual({"pass123", "*"}, {Frm.TxtPW.Text, Frm.TxtPW.PasswordChar.ToString})
+    End Sub
+
+    <Test> Public Sub AUserWithoutRemarksShowsNoneFromThePreviousOne()
+        ExecuteQuery("Update User_Master set Remarks=NULL")
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        AddUser(Main, "field1", "pass123")
+        Dim Frm As FrmUserManagementNew = Main.ActiveMdiChild
+        Main.TS.Items("Navigate").PerformClick()
+        Main.TS.Items("Next").PerformClick()
+        Frm.TxtRemarks.Text = "Night shift"
+        Main.TS.Items("Edit").PerformClick()
+        Main.TS.Items("Save").PerformClick()
+        Main.TS.Items("Navigate").PerformClick()
+        Main.TS.Items("Next").PerformClick()
+        Main.TS.Items("Previous").PerformClick()
+        Assert.AreEqual("", Frm.TxtRemarks.Text)
+    End Sub
 End Class
