@@ -42,7 +42,8 @@ Public Class FrmVlgSelection
                 ' Leaves the dialog open with SelectedVLGs empty.
                 Exit Sub
             Else
-                If dgv.RowCount <= 25 Then
+                ' An empty grid (e.g. filtered to no rows) has nothing to take.
+                If dgv.RowCount > 0 Then
                     For Each row As DataGridViewRow In dgv.Rows
                         SelectedVLGs = SelectedVLGs & "," & row.Cells("DORVOMEX_ID").Value
                     Next

@@ -27,10 +27,11 @@ Public Class frmCustomized
                 If drs.Count >= 2 Then
                     drs(0).Delete()
                     ' AcceptChanges after Delete takes the row out of the table, so it no longer
-                    ' appears in filtered views.
-                    drs(0).AcceptChanges()
+                    ' appears in filtered views. Rows read from a .caltetro file are new rows, which
+                    ' Delete takes out at once, so the table's changes are accepted, not the row's.
+                    CustDBManageDset.Tables("Analysis_Man").AcceptChanges()
                     drs(1).Delete()
-                    drs(1).AcceptChanges()
+                    CustDBManageDset.Tables("Analysis_Man").AcceptChanges()
                 End If
             End If
             '--- Show  General Data, Raw Data value and Derived Score 
@@ -254,15 +255,19 @@ Public Class frmCustomized
                 SelColumns &= "," & CType(item, DataRowView).Row.ItemArray(1)
             End If
         Next
-        ' Strips the leading comma. With nothing checked the string is empty and this call throws.
-        SelColumns = SelColumns.Substring(1, SelColumns.Length - 1)
+        ' Strips the leading comma; with nothing checked the string stays empty.
+        SelColumns = SelColumns.TrimStart(",")
 
         Dim aryCol As String() = SelColumns.Split(",")
         For Each sCol As String In aryCol
-            ' Drops names that have no column in Analysis, matching each name together with its
-            ' leading comma.
-            If CustGeoDsetOrg.Tables("Analysis").Columns(sCol) Is Nothing Then SelColumns = SelColumns.Replace("," & sCol, "")
+            ' Drops names that have no column in Analysis, matching each whole name between
+            ' commas.
+            If CustGeoDsetOrg.Tables("Analysis").Columns(sCol) Is Nothing Then SelColumns = ("," & SelColumns & ",").Replace("," & sCol & ",", ",").Trim(",")
         Next
+        If SelColumns = "" Then
+            MessageBox.Show("Kindly check at least one column to export.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         '--- Fill grid
         FillGrid_WithCheck(MakeDuplicateTable(CustGeoDsetOrg.Tables("Analysis"), SelColumns), dgv1, "DORVOMEX_ID", System.ComponentModel.ListSortDirection.Ascending)
         SetSettingDGV(dgv1)

@@ -199,7 +199,8 @@ Public Class frmDataValidation
 
 
         Application.DoEvents()
-        dgvDataValidation.Columns(UniqueField).Frozen = True
+        ' The caller's name column is frozen, with the columns left of it; a table without it freezes none.
+        If DsetValidation.Tables(dgvDataValidation.Tag).Columns(FrozenColumn) IsNot Nothing Then dgvDataValidation.Columns(DsetValidation.Tables(dgvDataValidation.Tag).Columns(FrozenColumn).ColumnName).Frozen = True
 
         ' An empty table is reported after the column checks, which find no rows to test.
         If DsetValidation.Tables(dgvDataValidation.Tag).Rows.Count = 0 Then
@@ -508,7 +509,7 @@ Public Class frmDataValidation
                             ' removed, plus "_Exposure". For example, a column "xc3" is checked
                             ' against "x_Exposure". Without that column in az_area_Exp, no
                             ' exposure rule applies.
-                            If Not GeoDsetOrg.Tables("az_area_Exp").Columns(CurColumnsName.Replace("c3", "").Replace("c6", "") & "_Exposure") Is Nothing Then
+                            If Not GeoDsetOrg.Tables("az_area_Exp").Columns(CurColumnsName.Replace("c3", "").Replace("c6", "") & "_Exposure") Is Nothing AndAlso Not IsDBNull(dgvDataValidation.Item(UniqeColumns, row.Index).Value) Then
 
                                 If CurColumnsName.Contains("c3") Then
                                     ' "Not ... < 1" means at least one az_area_Exp row for this
@@ -549,7 +550,7 @@ Public Class frmDataValidation
                     End If
 
                     'CHECKING RELATIONSHIP BETWEEN TABLES
-                    If RelationshipTable <> "" And col.DataPropertyName = RelationshipSourceField Then
+                    If RelationshipTable <> "" And col.DataPropertyName = RelationshipSourceField AndAlso Not IsDBNull(row.Cells(RelationshipSourceField).Value) Then
                         ' Each value in the source field must match at least one row of the parent
                         ' table. An adm2 row with adm1_id 4 needs an adm1 row with adm1_id 4. The
                         ' value is placed unquoted, so the two fields are compared as numbers.
@@ -568,7 +569,7 @@ Public Class frmDataValidation
                         ' Only districts that at least one settlement points to through
                         ' dorvomex_dist_id must fill their hq_ fields, and a gap is logged as a
                         ' Warning rather than an Error.
-                        If DsetValidation.Tables("settlement").Select("dorvomex_dist_id=" & row.Cells("dorvomex_id").Value).Length > 0 Then
+                        If Not IsDBNull(row.Cells("dorvomex_id").Value) AndAlso DsetValidation.Tables("settlement").Select("dorvomex_dist_id=" & row.Cells("dorvomex_id").Value).Length > 0 Then
                             If row.Cells(CurColumnsName).Value Is DBNull.Value Then
                                 CheckForDuplicate = True
                                 ErrorMessage = "The " & row.Cells("adm2_n_en").Value & " district is the targeted district and " & CurColumnsName & " field contain null value."
@@ -587,7 +588,7 @@ Public Class frmDataValidation
                     If dgvDataValidation.Tag = "vuln_param_lz" And CurColumnsName = "p1" Then
                         ' p1 must equal males plus females. For example, p1 120 with p2a 60 and
                         ' p2b 55 is logged.
-                        If row.Cells("p1").Value <> (row.Cells("p2a").Value + row.Cells("p2b").Value) Then
+                        If Not (IsDBNull(row.Cells("p1").Value) Or IsDBNull(row.Cells("p2a").Value) Or IsDBNull(row.Cells("p2b").Value)) AndAlso row.Cells("p1").Value <> (row.Cells("p2a").Value + row.Cells("p2b").Value) Then
                             ErrorMessage = "The total number of people in the living zone does not match the number of males + females."
                             CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
@@ -619,13 +620,13 @@ Public Class frmDataValidation
 
                         ' The same p1 must also equal the three age groups: p2c 30, p2d 70 and p2e
                         ' 20 match p1 120.
-                        If row.Cells("p1").Value <> (row.Cells("p2c").Value + row.Cells("p2d").Value + row.Cells("p2e").Value) Then
+                        If Not (IsDBNull(row.Cells("p1").Value) Or IsDBNull(row.Cells("p2c").Value) Or IsDBNull(row.Cells("p2d").Value) Or IsDBNull(row.Cells("p2e").Value)) AndAlso row.Cells("p1").Value <> (row.Cells("p2c").Value + row.Cells("p2d").Value + row.Cells("p2e").Value) Then
                             ErrorMessage = "The total number of people in the living zone does not match the number of Childrens (<12 yrs) + Adults (12 to 60 yrs) + Senior Citizen (>60 yrs)."
                             CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
-                    If dgvDataValidation.Tag = "settlement" And CurColumnsName = "caltetro_status" Then
+                    If dgvDataValidation.Tag = "settlement" And CurColumnsName = "caltetro_status" AndAlso Not IsDBNull(row.Cells("caltetro_status").Value) AndAlso Not IsDBNull(row.Cells("dorvomex_id").Value) Then
                         ' Completed needs at least one activity zone row with this dorvomex_id,
                         ' and Pending at 803 needs none. Other statuses are not checked.
                         If row.Cells("caltetro_status").Value = "Completed" And DsetValidation.Tables("activity_zone").Select("dorvomex_id=" & row.Cells("dorvomex_id").Value).Length = 0 Then

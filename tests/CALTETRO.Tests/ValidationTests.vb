@@ -63,6 +63,22 @@ Imports DocumentFormat.OpenXml.Spreadsheet
                          "living_zone | 3 | local_id | Unique column local_id contain duplicate values"}, Listed)
     End Sub
 
+    <Test> Public Sub ValidationListsANullStatusAndANullPopulationOnlyAsNull()
+        ' Gamma Village has no status and living zone 11010101 no female count.
+        ImportChanged("settlement.csv", "Gamma Village,Pending,", "Gamma Village,,", "Living_Zone_Info.csv", "11010101,120,58,62,", "11010101,120,58,,")
+        ClickMenu(Main, "&Data", "Data Validation")
+        Dim Frm As frmDataValidation = Main.MdiChildren.OfType(Of frmDataValidation).Single()
+        Do While Frm.btnNext.Text = "Next"
+            Frm.btnNext.PerformClick()
+        Loop
+        Paths.Enqueue(Path.Combine(Work, "errors.xlsx"))
+        Frm.btnNext.PerformClick()
+
+        Dim Sheet As List(Of String()) = ReadSheet(Path.Combine(Work, "errors.xlsx"))
+        Assert.AreEqual({"settlement | caltetro_status | Contained null value", "vuln_param_lz | p2b | Contained null value"},
+                        Sheet.Skip(1).Select(Function(R) String.Join(" | ", R(Array.IndexOf(Sheet(0), "Table/Layer_Name")), R(Array.IndexOf(Sheet(0), "Issue_Field")), R(Array.IndexOf(Sheet(0), "Issue")))).ToArray())
+    End Sub
+
     <Test> Public Sub CustomizedExportWritesTheCheckedColumns()
         Import(Work, "", True)
         ClickMenu(Main, "&Data", "Customized Export")
@@ -100,5 +116,49 @@ Imports DocumentFormat.OpenXml.Spreadsheet
         Pick.Start()
         ClickMenu(Main, "&Data", "Village Profile")
         Assert.AreEqual({"110101", "110103"}, SelectedVLGs.Split(",").OrderBy(Function(ID) ID).ToArray())
+    End Sub
+
+    <Test> Public Sub CustomizedExportOfAnOpenedFileListsTheColumns()
+        ' A .caltetro file is opened, and latitude and longitude are not wanted.
+        Paths.Enqueue(Import(Work, "", False))
+        Dim Db As New frmDBSelection
+        Db.Show()
+        Db.rbOLD_DB.Checked = True
+        Db.btnLoadDB.PerformClick()
+        ClickMenu(Main, "&Data", "Customized Export")
+        Dim Frm As frmCustomized = Main.MdiChildren.OfType(Of frmCustomized).Single()
+        Assert.IsTrue(Frm.lstGenerals.Items.Cast(Of Object).Any(Function(I) Frm.lstGenerals.GetItemText(I) = "Settlement Name"))
+        Assert.IsFalse(Frm.lstGenerals.Items.Cast(Of Object).Any(Function(I) Frm.lstGenerals.GetItemText(I) = "Latitude"))
+    End Sub
+
+    <Test> Public Sub CustomizedExportWithNothingCheckedAsksForAColumn()
+        Import(Work, "", True)
+        ClickMenu(Main, "&Data", "Customized Export")
+        Main.MdiChildren.OfType(Of frmCustomized).Single().btnExport.PerformClick()
+        Assert.AreEqual("Kindly check at least one column to export.", Messages.Last())
+    End Sub
+
+    <Test> Public Sub CustomizedExportLeavesOutAFirstColumnThatIsNotThere()
+        ' Imported without latitude and longitude, which are then wanted (F12 in the database selection).
+        Import(Work, "", False)
+        IsLatLongRequired = True
+        ClickMenu(Main, "&Data", "Customized Export")
+        Dim Frm As frmCustomized = Main.MdiChildren.OfType(Of frmCustomized).Single()
+        For Each Name As String In {"Latitude", "Settlement Name"}
+            Frm.lstGenerals.SetItemChecked(Frm.lstGenerals.Items.Cast(Of Object).ToList().FindIndex(Function(I) Frm.lstGenerals.GetItemText(I) = Name), True)
+        Next
+        Paths.Enqueue(Path.Combine(Work, "columns.xlsx"))
+        Frm.btnExport.PerformClick()
+        Assert.AreEqual({"Settlement Name"}, ReadSheet(Path.Combine(Work, "columns.xlsx"))(0))
+    End Sub
+
+    <Test> Public Sub VillageSelectionOfAGridFilteredToNoRowsTakesNothing()
+        Import(Work, "", True)
+        Dim Frm As New FrmVlgSelection
+        Frm.Show()
+        CType(Frm.dgv.DataSource, DataTable).DefaultView.RowFilter = "stlmnt_n_en = 'Nowhere'"
+        Frm.btnOK.PerformClick()
+        Assert.AreEqual("", SelectedVLGs)
+        StringAssert.StartsWith("Kindly select atleast one row", Messages.Last())
     End Sub
 End Class
