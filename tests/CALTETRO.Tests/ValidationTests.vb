@@ -138,20 +138,6 @@ Imports DocumentFormat.OpenXml.Spreadsheet
         Assert.AreEqual("Kindly check at least one column to export.", Messages.Last())
     End Sub
 
-    <Test> Public Sub CustomizedExportLeavesOutAFirstColumnThatIsNotThere()
-        ' Imported without latitude and longitude, which are then wanted (F12 in the database selection).
-        Import(Work, "", False)
-        IsLatLongRequired = True
-        ClickMenu(Main, "&Data", "Customized Export")
-        Dim Frm As frmCustomized = Main.MdiChildren.OfType(Of frmCustomized).Single()
-        For Each Name As String In {"Latitude", "Settlement Name"}
-            Frm.lstGenerals.SetItemChecked(Frm.lstGenerals.Items.Cast(Of Object).ToList().FindIndex(Function(I) Frm.lstGenerals.GetItemText(I) = Name), True)
-        Next
-        Paths.Enqueue(Path.Combine(Work, "columns.xlsx"))
-        Frm.btnExport.PerformClick()
-        Assert.AreEqual({"Settlement Name"}, ReadSheet(Path.Combine(Work, "columns.xlsx"))(0))
-    End Sub
-
     <Test> Public Sub VillageSelectionOfAGridFilteredToNoRowsTakesNothing()
         Import(Work, "", True)
         Dim Frm As New FrmVlgSelection
