@@ -507,8 +507,8 @@ Public Class frmDataValidation
                         If Not GeoDsetOrg.Tables("az_area_Exp") Is Nothing Then
                             ' The exposure column is the settlement column name with "c3" or "c6"
                             ' removed, plus "_Exposure". For example, a column "xc3" is checked
-                            ' against "x_Exposure". Without that column in az_area_Exp, no
-                            ' exposure rule applies.
+                            ' against "x_Exposure". Without that column in az_area_Exp, or for a
+                            ' row with a null key, no exposure rule applies.
                             If Not GeoDsetOrg.Tables("az_area_Exp").Columns(CurColumnsName.Replace("c3", "").Replace("c6", "") & "_Exposure") Is Nothing AndAlso Not IsDBNull(dgvDataValidation.Item(UniqeColumns, row.Index).Value) Then
 
                                 If CurColumnsName.Contains("c3") Then
@@ -553,7 +553,8 @@ Public Class frmDataValidation
                     If RelationshipTable <> "" And col.DataPropertyName = RelationshipSourceField AndAlso Not IsDBNull(row.Cells(RelationshipSourceField).Value) Then
                         ' Each value in the source field must match at least one row of the parent
                         ' table. An adm2 row with adm1_id 4 needs an adm1 row with adm1_id 4. The
-                        ' value is placed unquoted, so the two fields are compared as numbers.
+                        ' value is placed unquoted, so the two fields are compared as numbers. A
+                        ' null value is left to the null check.
                         If DsetValidation.Tables(RelationshipTable).Select(RelationshipDestinationField & "=" & row.Cells(RelationshipSourceField).Value).Length = 0 Then
                             CheckForDuplicate = True
                             ErrorMessage = "The " & RelationshipSourceField & " field's value of " & row.Cells(RelationshipSourceField).Value & " does not have any corresponding data in the " & RelationshipTable & " layer/table"
