@@ -69,49 +69,52 @@ Public Class FrmWMP_DataExport
                 dSet.WriteXml(dirPath, XmlWriteMode.WriteSchema)
             End If
         Else
-            If rbSynchronization.Checked = True Then
-                GenerateConStr("WMS", "SQL")
-                Dim deleteResult As Object
-                ' Quotes are doubled so each ID stays one SQL literal, e.g. A and B'C give
-                ' A','B''C inside ('...').
-                Dim str As Object = String.Join("','", dSet.Tables("WMP_Source").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
-                OpenDataSet("WMP_Dest", "Select Global_ID from WMP where Global_ID in ('" & str & "')", dSet)
-                If dSet.Tables("WMP_Dest").Rows.Count >= 1 AndAlso MessageBox.Show(dSet.Tables("WMP_Dest").Rows.Count & " record(s) already exist on the server. Do you want to replce existing record(s) with the latest?", "Question?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    deleteResult = ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & str & "')")
-                    ' Rows with a null Global_ID are never uploaded.
-                    dRows = dSet.Tables("WMP_Source").Select("Global_ID is not null", "Global_ID")
-                Else
-                    Dim str1 As Object = String.Join("','", dSet.Tables("WMP_Dest").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
-                    ' If nothing exists on the server, this list is empty and every row with a
-                    ' Global_ID other than an empty one is uploaded.
-                    dRows = dSet.Tables("WMP_Source").Select("Global_ID not in ('" & str1 & "')", "Global_ID")
+            Try
+                If rbSynchronization.Checked = True Then
+                    GenerateConStr("WMS", "SQL")
+                    Dim deleteResult As Object
+                    ' Quotes are doubled so each ID stays one SQL literal, e.g. A and B'C give
+                    ' A','B''C inside ('...').
+                    Dim str As Object = String.Join("','", dSet.Tables("WMP_Source").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
+                    OpenDataSet("WMP_Dest", "Select Global_ID from WMP where Global_ID in ('" & str & "')", dSet)
+                    If dSet.Tables("WMP_Dest").Rows.Count >= 1 AndAlso MessageBox.Show(dSet.Tables("WMP_Dest").Rows.Count & " record(s) already exist on the server. Do you want to replce existing record(s) with the latest?", "Question?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                        deleteResult = ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & str & "')")
+                        ' Rows with a null Global_ID are never uploaded.
+                        dRows = dSet.Tables("WMP_Source").Select("Global_ID is not null", "Global_ID")
+                    Else
+                        Dim str1 As Object = String.Join("','", dSet.Tables("WMP_Dest").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
+                        ' If nothing exists on the server, this list is empty and every row with a
+                        ' Global_ID other than an empty one is uploaded.
+                        dRows = dSet.Tables("WMP_Source").Select("Global_ID not in ('" & str1 & "')", "Global_ID")
+                    End If
                 End If
-            End If
 
-            ' New IDs start at the server's next auto number and run one apart, e.g. 3 rows from
-            ' 120 get 120, 121 and 122.
-            AutoID = GetNextAutoNo("WMP", "ID", "")
-            ' The key is cleared so that renumbered ID values cannot clash with a key constraint
-            ' while the loop runs.
-            dSet.Tables("WMP_Source").PrimaryKey = Nothing
-            For Each row As DataRow In dRows
-                row("ID") = AutoID
-                ' AcceptChanges followed by SetAdded marks each selected row as a new insert,
-                ' whatever its earlier state.
-                row.AcceptChanges()
-                row.SetAdded()
-                AutoID += 1
-            Next
-            dSet.Tables("WMP_Source").TableName = "WMP"
-            result = UpdateDataTable(dSet.Tables("WMP"), "")
-            If dRows.Length >= 1 And result >= 1 Then
-                MessageBox.Show(result & " record(s) sucessfully uploaded on the server.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Else
-                MessageBox.Show("No any record uploaded on the server.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            End If
-            ' The upload branch moved the connection to the server, so it is pointed back at the
-            ' local database for the next query.
-            GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
+                ' New IDs start at the server's next auto number and run one apart, e.g. 3 rows from
+                ' 120 get 120, 121 and 122.
+                AutoID = GetNextAutoNo("WMP", "ID", "")
+                ' The key is cleared so that renumbered ID values cannot clash with a key constraint
+                ' while the loop runs.
+                dSet.Tables("WMP_Source").PrimaryKey = Nothing
+                For Each row As DataRow In dRows
+                    row("ID") = AutoID
+                    ' AcceptChanges followed by SetAdded marks each selected row as a new insert,
+                    ' whatever its earlier state.
+                    row.AcceptChanges()
+                    row.SetAdded()
+                    AutoID += 1
+                Next
+                dSet.Tables("WMP_Source").TableName = "WMP"
+                result = UpdateDataTable(dSet.Tables("WMP"), "")
+                If dRows.Length >= 1 And result >= 1 Then
+                    MessageBox.Show(result & " record(s) sucessfully uploaded on the server.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Else
+                    MessageBox.Show("No any record uploaded on the server.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                End If
+            Finally
+                ' The upload branch moved the connection to the server, so it is pointed back at the
+                ' local database for the next query.
+                GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
+            End Try
         End If
     End Sub
 

@@ -172,8 +172,11 @@ Public Class FrmWMP_Entry
             If CheckValidation() Then
                 If tlbState = ToolbarState.StateAdd Then
                     ' Global_ID is the dorvomex id from column 2 of the selected village row, "_",
-                    ' then ConvertDateToLong of the observation date. The lookup only searches
-                    ' rows loaded into DT, which are those from the last two days.
+                    ' then ConvertDateToLong of the observation date. DT holds only the rows of the
+                    ' last two days, so a stored row with that Global_ID is read into it first.
+                    Dim DA As New OleDb.OleDbDataAdapter(New OleDb.OleDbCommand("Select * from " & TableName & " where Global_ID=?", DBConn))
+                    DA.SelectCommand.Parameters.AddWithValue("Global_ID", DirectCast(cmbDORVOMEX_ID.SelectedItem, DataRowView).Row.ItemArray(2) & "_" & ConvertDateToLong(dtObservationDate.Value.Date))
+                    DA.Fill(DT)
                     If DT.Select("Global_ID='" & DirectCast(cmbDORVOMEX_ID.SelectedItem, DataRowView).Row.ItemArray(2) & "_" & ConvertDateToLong(dtObservationDate.Value.Date) & "'").Length >= 1 Then
                         ' Answering No leaves the form filled and saves nothing.
                         If MessageBox.Show("Entry already exist of the given village in the database'" & cmbDORVOMEX_ID.Text & "'. Do you want to replace it?", "Info", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -200,9 +203,10 @@ Public Class FrmWMP_Entry
                         ' CurRow is the DT index last filled by FillRecords.
                         DRow = DT.Rows.Item(CurRow)
                     End If
-                    ' Both values are Nothing until a record has been filled.
-                    If Not Create_Users Is Nothing Then DRow("Entry_By") = Create_Users
-                    If Not Create_Dates Is Nothing Then DRow("Entry_Date") = Create_Dates
+                    ' Both values are Nothing until a record has been filled. They belong to the
+                    ' filled record, so a replaced row keeps its own.
+                    If Not replaceData AndAlso Not Create_Users Is Nothing Then DRow("Entry_By") = Create_Users
+                    If Not replaceData AndAlso Not Create_Dates Is Nothing Then DRow("Entry_Date") = Create_Dates
                     DRow("Modify_By") = User_ACodes
                     DRow("Modify_Date") = Date.Now
                 End If
@@ -275,9 +279,10 @@ Public Class FrmWMP_Entry
     Private Sub DGV_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv.CellDoubleClick
         Try
             Call ClearCtl()
-            ' The grid row index is used as the DT row index by FillRecords and procSave. A header
-            ' double-click gives -1, which FillRecords reports as an error.
-            CurRow = e.RowIndex
+            ' The grid may be sorted or filtered, so its row is mapped to the DT row index that
+            ' FillRecords and procSave use. A header double-click gives -1, which is reported as
+            ' an error.
+            CurRow = DT.Rows.IndexOf(DirectCast(dgv.Rows(e.RowIndex).DataBoundItem, DataRowView).Row)
             Call FillRecords(CurRow)
 
             tlbState = ToolbarState.StateView
@@ -342,7 +347,10 @@ Public Class FrmWMP_Entry
 
 
             Call dgv.ClearSelection()
-            dgv.Rows(RecordIndex).Selected = True
+            ' The grid row is found by ID, as the grid may be sorted or filtered; a row filtered
+            ' out is not selected.
+            Dim GridRow As Integer = dgvBinding.Find("ID", DRow("ID"))
+            If GridRow >= 0 Then dgv.Rows(GridRow).Selected = True
             ' The position is shown 1-based. CurRow 0 of 5 rows shows "1 - 5".
             Call SetStatusMessage(CurRow + 1 & " - " & DT.Rows.Count, Me)
             DRow = Nothing

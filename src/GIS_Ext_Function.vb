@@ -82,7 +82,7 @@ Module GIS_Ext_Function
         xmlHTTP1 = New MSXML2.XMLHTTP60
 
         'Below Paramenter contains Empty-Field for JSON output if possible than try with JSON as it have reply string format is more faster plus easy to read by making Tree and it is compact in less code
-        xmlHTTP1.open("GET", "https://maps.googleapis.com/maps/api/place/queryautocomplete/xml?&key=YOUR_GOOGLE_API_KEY&input=" & Place_Name, False)
+        xmlHTTP1.open("GET", "https://maps.googleapis.com/maps/api/place/queryautocomplete/xml?&key=YOUR_GOOGLE_API_KEY&input=" & Uri.EscapeDataString(Place_Name), False)
 
         ''=============== XML PARSE  ============================
         xmlHTTP1.send() ' 'This is the line that actually sends the request to GoogleServer
@@ -302,7 +302,8 @@ Module GIS_Ext_Function
 
     ''' <summary>
     ''' Reads the saved reply files named "from-to.xml" for every pair in JK_to_JK_Distance, merges
-    ''' them into one DataSet and saves it through DCommon. Pairs without a file are skipped.
+    ''' them into one DataSet and saves it through DCommon. Pairs without a file, or with the empty
+    ''' file that a failed lookup leaves, are skipped.
     ''' </summary>
     Private Function GetDataFromHDisk()
         Dim dTBLErrLog = New DataTable
@@ -316,7 +317,7 @@ Module GIS_Ext_Function
             tmpDset = New DataSet
 
             fstr = rw.Item("frmJK_Ncode") & "-" & rw.Item("toJK_Ncode")
-            If File.Exists("C:\GoogleRoadNetwork\" & fstr & ".xml") = True Then
+            If File.Exists("C:\GoogleRoadNetwork\" & fstr & ".xml") = True AndAlso New FileInfo("C:\GoogleRoadNetwork\" & fstr & ".xml").Length > 0 Then
 
                 tmpDset.ReadXml("C:\GoogleRoadNetwork\" & fstr & ".xml")
                 ' The first file found becomes the accumulator. Later files only add rows to

@@ -48,6 +48,7 @@ Public Class WMP
                     Upload_Data(ObservationDate, Country)
                 End If
             End If
+            Return True
         End If
     End Function
     Public Function CleanInvalidValues(value As String) As String
@@ -115,7 +116,7 @@ Public Class WMP
                                 ' The sheet name gives the village key. For example, sheet
                                 ' "Village1$" with country AF gives "AF-Village1" once "$", quotes
                                 ' and "WMP" are removed.
-                                If wmpMasterDT.Select("ctr_vlg='" & CountryName & "-" & dt.TableName.Replace("$", "").Replace("'", "").Replace("WMP", "").Trim & "'").Length >= 1 Then
+                                If wmpMasterDT.Select("ctr_vlg='" & CountryName.Trim & "-" & dt.TableName.Replace("$", "").Replace("'", "").Replace("WMP", "").Trim & "'").Length >= 1 Then
                                     NewRow("dorvomex_id") = wmpMasterDT.Select("ctr_vlg='" & CountryName.Trim & "-" & dt.TableName.Replace("$", "").Replace("'", "").Replace("WMP", "").Trim & "'")(0).Item("DORVOMEX_ID")
                                     NewRow("District_Name") = wmpMasterDT.Select("ctr_vlg='" & CountryName.Trim & "-" & dt.TableName.Replace("$", "").Replace("'", "").Replace("WMP", "").Trim & "'")(0).Item("District")
                                 Else
@@ -174,9 +175,9 @@ Public Class WMP
             Next
             Return wmpDT
         Catch ex As Exception
-            ' Rows added before the failure stay in wmpDT, and ImportData ignores this return
-            ' value.
-            Return Nothing
+            ' The error goes on to ImportData's caller, so the rows merged before it are not
+            ' uploaded.
+            Throw
         End Try
 
     End Function

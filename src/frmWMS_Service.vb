@@ -4,8 +4,8 @@ Public Class frmWMS_Service
 
     Private Sub TimerEmail_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerEmail.Tick
         Try
-            ' The timer is off while importing so no second tick starts mid-run; Finally always
-            ' turns it back on.
+            ' The timer is off while importing so no second tick starts mid-run; Finally turns it
+            ' back on unless Stop was pressed meanwhile.
             TimerEmail.Enabled = False
             lblTime.Text = Date.Now
             ' The first tick comes after 5 seconds; after that, ticks come hourly (3,600,000 ms).
@@ -21,7 +21,7 @@ Public Class frmWMS_Service
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
-            TimerEmail.Enabled = True
+            TimerEmail.Enabled = Not TimerStop
         End Try
     End Sub
 

@@ -31,6 +31,55 @@ Imports DocumentFormat.OpenXml.Spreadsheet
         ExecuteQuery("INSERT INTO WMP (Global_ID, dorvomex_id, Observation_Date, avalanche_occurs, snow_depth) VALUES ('" & Village & "_20261210', '" & Village & "', #12/10/2026#, 'No', 80.5)")
     End Sub
 
+    Private Sub AddFullObservation(ByVal Id As Integer, ByVal Village As String, ByVal Day As Date, ByVal By As String)
+        ExecuteQuery("INSERT INTO WMP (ID, Global_ID, dorvomex_id, District_Name, Observation_Date, avalanche_occurs, snow_depth, snowfall_amount, is_snowfall_rate_greater, wind_speed, wind_direction, max_temperature, min_temperature, freezing_mountain_top, did_it_rain, rainfall_amount, Entry_By, Entry_Date) VALUES (" & Id & ", '" & Village & "_" & Day.ToString("yyyyMMdd") & "', '" & Village & "', 'District', #" & Day.ToString("yyyy-MM-dd") & "#, 'No', " & Id & ", 0, 'No', 0, 'N', 0, 0, 'No', 'No', 0, '" & By & "', #2026-01-01#)")
+    End Sub
+
+    Private Function OpenEntry(ByVal Main As FrmMain) As FrmWMP_Entry
+        ClickMenu(Main, "&Weather", "WMP Entry")
+        Return Main.MdiChildren.OfType(Of FrmWMP_Entry).Single()
+    End Function
+
+    Private Sub DoubleClickRow(ByVal Frm As FrmWMP_Entry, ByVal Row As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Frm.dgv, {New DataGridViewCellEventArgs(1, Row)})
+    End Sub
+
+    ''' <summary>Adds an entry through the toolbar and saves it, answering Yes to a replace.</summary>
+    Private Sub SaveEntry(ByVal Main As FrmMain, ByVal Frm As FrmWMP_Entry, ByVal Village As String, ByVal Day As Date)
+        Main.TS.Items("AddNew").PerformClick()
+        Frm.cmbDORVOMEX_ID.SelectedValue = Village
+        Frm.dtObservationDate.Value = Day
+        Frm.cmbAvalancheOccur.Text = "Yes"
+        Frm.cmbSnowfallRate.Text = "No"
+        Frm.txtWindDirection.Text = "NW"
+        Frm.cmbFreezingTopMountain.Text = "Yes"
+        Frm.cmbDidRain.Text = "No"
+        Answer = Function(Text) If(Text.Contains("already exist"), DialogResult.Yes, DialogResult.OK)
+        Main.TS.Items("Save").PerformClick()
+    End Sub
+
+    ''' <summary>Puts a one-sheet workbook in the Afghanistan team folder, starts the service and stops it after its first tick.</summary>
+    Private Function RunService(ByVal Rows As Object()()) As frmWMS_Service
+        ' The service reads E:\CloudData\... relative to the working folder.
+        Environment.CurrentDirectory = NewFolder()
+        For Each Country As String In {"1 - Afghanistan", "2 - Pakistan", "3 - Tajikistan"}
+            Directory.CreateDirectory("E:\CloudData\Dropbox\WMP - Data Tracking\" & Country)
+        Next
+        MakeWorkbook("Teams.xlsx", "Village1", Rows)
+        Process.Start(New ProcessStartInfo("cp", "Teams.xlsx ""E:\CloudData\Dropbox\WMP - Data Tracking\1 - Afghanistan/""") With {.UseShellExecute = False}).WaitForExit()
+
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        ClickMenu(Main, "&Weather", "WMS Service")
+        RunService = Main.MdiChildren.OfType(Of frmWMS_Service).Single()
+        RunService.btnStart.PerformClick()
+        Dim Until As Date = Now.AddSeconds(30)
+        While RunService.lblTime.Text = "Label1" AndAlso Now < Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        RunService.btnStop.PerformClick()
+    End Function
+
     Private Function CentralRows(ByVal Db As String) As DataTable
         GenerateConStr(Db, "SQL")
         CentralRows = OpenDataTable("WMP", "Select * from WMP order by Global_ID")
@@ -102,27 +151,10 @@ Imports DocumentFormat.OpenXml.Spreadsheet
     End Sub
 
     <Test> Public Sub TheServiceImportsAWorkbookFromItsFolderAndUploadsIt()
-        ' The service reads E:\CloudData\... relative to the working folder.
-        Environment.CurrentDirectory = NewFolder()
-        For Each Country As String In {"1 - Afghanistan", "2 - Pakistan", "3 - Tajikistan"}
-            Directory.CreateDirectory("E:\CloudData\Dropbox\WMP - Data Tracking\" & Country)
-        Next
-        MakeWorkbook("Teams.xlsx", "Village1", {
+        Dim Frm As frmWMS_Service = RunService({
             New Object() {"Date", "Avalanche", "Snowfall", "Snow depth", "Snowfall rate", "Wind speed", "Wind direction", "Max temp", "Min temp", "Freezing top", "Rain", "Rainfall"},
             New Object() {Today.AddDays(-2), "No", 5.0, 120.5, "No", 3.5, "NW", 2.0, -8.5, "Yes", "No", 0.0},
             New Object() {Today.AddDays(-1), "Yes", 10.0, 130.0, "Yes", 4.0, "N", 1.0, -10.0, "Yes", "Yes", 2.5}})
-        Process.Start(New ProcessStartInfo("cp", "Teams.xlsx ""E:\CloudData\Dropbox\WMP - Data Tracking\1 - Afghanistan/""") With {.UseShellExecute = False}).WaitForExit()
-
-        Dim Main As FrmMain = LogIn("admin", "admin123")
-        ClickMenu(Main, "&Weather", "WMS Service")
-        Dim Frm As frmWMS_Service = Main.MdiChildren.OfType(Of frmWMS_Service).Single()
-        Frm.btnStart.PerformClick()
-        Dim Until As Date = Now.AddSeconds(30)
-        While Frm.lblTime.Text = "Label1" AndAlso Now < Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        End While
-        Frm.btnStop.PerformClick()
         Assert.IsEmpty(Messages)
         Assert.IsFalse(Frm.TimerEmail.Enabled)
 
@@ -135,7 +167,64 @@ Imports DocumentFormat.OpenXml.Spreadsheet
         Assert.AreEqual("IMPORTUSER", Rows.Rows(1)("Entry_By"))
         Assert.AreEqual(2, CentralRows("WeatherDB").Rows.Count)
         Frm.btnClose.PerformClick()
-        Assert.IsEmpty(Main.MdiChildren.OfType(Of frmWMS_Service))
+        Assert.IsEmpty(Application.OpenForms.OfType(Of frmWMS_Service))
+    End Sub
+
+    <Test> Public Sub AWorkbookWithABadCellIsReportedAndNothingOfItIsSaved()
+        RunService({
+            New Object() {"Date", "Avalanche", "Snowfall", "Snow depth", "Snowfall rate", "Wind speed", "Wind direction", "Max temp", "Min temp", "Freezing top", "Rain", "Rainfall"},
+            New Object() {Today.AddDays(-2), "No", 5.0, 120.5, "No", 3.5, "NW", 2.0, -8.5, "Yes", "No", 0.0},
+            New Object() {Today.AddDays(-1), "Yes", 10.0, "deep", "Yes", 4.0, "N", 1.0, -10.0, "Yes", "Yes", 2.5}})
+        StringAssert.Contains("deep", Messages.Single())
+        Assert.AreEqual(0, OpenDataTable("T", "Select * from WMP").Rows.Count)
+    End Sub
+
+    <Test> Public Sub StopPressedDuringATickStopsTheService()
+        Environment.CurrentDirectory = NewFolder()
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        ClickMenu(Main, "&Weather", "WMS Service")
+        Dim Frm As frmWMS_Service = Main.MdiChildren.OfType(Of frmWMS_Service).Single()
+        ' Stop is pressed as the tick begins; the tick then reports the missing team folders.
+        AddHandler Frm.lblTime.TextChanged, Sub() Frm.btnStop.PerformClick()
+        Frm.btnStart.PerformClick()
+        Dim Until As Date = Now.AddSeconds(30)
+        While Messages.Count = 0 AndAlso Now < Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Assert.AreEqual(1, Messages.Count)
+        Assert.IsFalse(Frm.TimerEmail.Enabled)
+    End Sub
+
+    <Test> Public Sub ADoubleClickOnAFilteredGridLoadsThatRow()
+        AddFullObservation(1, "AF0101001", Today, "alice")
+        AddFullObservation(2, "PK0201001", Today, "bob")
+        Dim Frm As FrmWMP_Entry = OpenEntry(LogIn("admin", "admin123"))
+        ' As the grid's header filter does.
+        CType(Frm.dgv.DataSource, BindingSource).Filter = "ID = 2"
+        DoubleClickRow(Frm, 0)
+        Assert.IsEmpty(Messages)
+        Assert.AreEqual("PK0201001", Frm.cmbDORVOMEX_ID.SelectedValue)
+        Assert.IsTrue(Frm.dgv.Rows(0).Selected)
+    End Sub
+
+    <Test> Public Sub ReplacingAnEntryKeepsItsOwnCreator()
+        AddFullObservation(1, "AF0101001", Today, "alice")
+        AddFullObservation(2, "PK0201001", Today, "bob")
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        Dim Frm As FrmWMP_Entry = OpenEntry(Main)
+        DoubleClickRow(Frm, 0)
+        SaveEntry(Main, Frm, "PK0201001", Today)
+        Assert.AreEqual("bob", OpenDataTable("T", "Select Entry_By from WMP where ID=2").Rows(0)(0))
+        Assert.AreEqual(2, OpenDataTable("T", "Select * from WMP").Rows.Count)
+    End Sub
+
+    <Test> Public Sub AnEntryForAnOlderStoredDateReplacesIt()
+        AddFullObservation(1, "AF0101001", Today.AddDays(-5), "carol")
+        Dim Main As FrmMain = LogIn("admin", "admin123")
+        SaveEntry(Main, OpenEntry(Main), "AF0101001", Today.AddDays(-5))
+        StringAssert.StartsWith("Entry already exist", Messages(0))
+        Assert.AreEqual(1, OpenDataTable("T", "Select * from WMP").Rows.Count)
     End Sub
 
     <Test> Public Sub AWmpFileIsWrittenForADate()
