@@ -44,6 +44,7 @@ Module Backup_Restore
         Dim tableName As String
         If Not IO.Directory.Exists(Dest) Then
             MessageBox.Show("Destination Not Reachable")
+            conClose()
             Exit Sub
         End If
         ' The day and month are padded to two digits. For example, day 5, month 3 gives "05-03-"
@@ -68,7 +69,7 @@ Module Backup_Restore
                 ' memory before anything is written.
                 Application.DoEvents()
                 tableName = CStr(row("TABLE_NAME"))
-                Dim sqlComm As String = "Select * from " & tableName
+                Dim sqlComm As String = "Select * from [" & tableName & "]"
                 DBDataAdapter.SelectCommand = New OleDb.OleDbCommand(sqlComm, DBConn)
                 DBCommandBuilder = New OleDb.OleDbCommandBuilder(DBDataAdapter)
                 Try
@@ -96,7 +97,7 @@ Module Backup_Restore
             DBDataSet.WriteXmlSchema(Dir & "\ZENLETRA_BackUp.hxsd")
             MessageBox.Show("Create backup complete successfully", Application.CompanyName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
-            MessageBox.Show("Paste gzip.exe in your SmartDBBackUp Folder.")
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -131,7 +132,7 @@ Module Backup_Restore
         For Each row In tablesTable.Rows
             If row("TABLE_TYPE") = "TABLE" Then
                 tableName = CStr(row("TABLE_NAME"))
-                Dim sqlComm As String = "Select * from " & tableName
+                Dim sqlComm As String = "Select * from [" & tableName & "]"
                 DBDataAdapter.SelectCommand = New OleDb.OleDbCommand(sqlComm, DBConn)
                 Try
                     ' The builder derives the INSERT command from the SELECT and must exist before
@@ -178,7 +179,7 @@ Module Backup_Restore
             Dim intBytesRead As Int32 = SourceStream.Read(bytBuffer, 0, bytBuffer.Length)
 
             ' open the output file
-            TargetStream = New System.IO.FileStream(destinationFile, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+            TargetStream = New System.IO.FileStream(destinationFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
             CompressionStream = New System.IO.Compression.GZipStream(TargetStream, System.IO.Compression.CompressionMode.Compress, True)
 
             ' compress the bytes

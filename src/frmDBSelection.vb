@@ -21,10 +21,9 @@ Public Class frmDBSelection
                 fldBrowse.ShowNewFolderButton = True
                 fldBrowse.RootFolder = System.Environment.SpecialFolder.MyComputer
                 fldBrowse.SelectedPath = Application.StartupPath + "/../../Database\CALTETRO_July15_FI.gdb"
-                ' The dialog result isn't checked. After Cancel, SelectedPath still holds the
-                ' preset path, so the import goes on if that folder exists.
-                fldBrowse.ShowDialog()
-                GeoDBPath = fldBrowse.SelectedPath
+                ' After Cancel, SelectedPath still holds the preset path, so the path is taken
+                ' only on OK; otherwise it is empty and nothing is imported.
+                GeoDBPath = If(fldBrowse.ShowDialog() = Windows.Forms.DialogResult.OK, fldBrowse.SelectedPath, String.Empty)
                 If String.IsNullOrEmpty(GeoDBPath) = False Then
                     GeoDBMode = True
 
@@ -140,10 +139,13 @@ Public Class frmDBSelection
 
                         Dim res As DialogResult = MessageBox.Show("Physical exposure of activity zone has not calculated in Geodatabase using script. Hence, the software will calculate now. This may take too much time compare to script run in Geodatabase. Do you want to software calculate Physical exposure?", "Information", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If res = Windows.Forms.DialogResult.Yes Then
-                            ' Yes renames whatever table is last in GeoDsetOrg at this moment to
-                            ' AZ_PhyExp, so this must stay directly after the hazard_zone import;
-                            ' adding or moving an import above changes which table gets the name.
-                            GeoDsetOrg.Tables(GeoDsetOrg.Tables.Count - 1).TableName = "AZ_PhyExp"
+                            ' Yes adds a copy of whatever table is last in GeoDsetOrg at this
+                            ' moment as AZ_PhyExp, so this must stay directly after the hazard_zone
+                            ' import; adding or moving an import above changes which table is
+                            ' copied. The hazard_zone table itself stays and is written as well.
+                            Dim tPhyExp As DataTable = GeoDsetOrg.Tables(GeoDsetOrg.Tables.Count - 1).Copy()
+                            tPhyExp.TableName = "AZ_PhyExp"
+                            GeoDsetOrg.Tables.Add(tPhyExp)
                         Else
                             ' No skips the calculation but still needs an az_phyExp table, because
                             ' Add_Data_Into_DBManagement builds Hazard_Master from it. Selecting
@@ -175,11 +177,13 @@ Public Class frmDBSelection
 
                         Dim res As DialogResult = MessageBox.Show("Physical exposure of Infrastructure has not calculated in Geodatabase using script. Hence, the software will calculate now. This may take too much time compare to script run in Geodatabase. Do you want to software calculate physical exposure of Infrastructure?", "Information", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                         If res = Windows.Forms.DialogResult.Yes Then
-                            ' As with AZ_PhyExp, the last table in GeoDsetOrg (here, after the
-                            ' Infrastructure import) becomes Infra_exposure. Its SF_OBJECTID and
+                            ' As with AZ_PhyExp, a copy of the last table in GeoDsetOrg (here, after
+                            ' the Infrastructure import) becomes Infra_exposure. Its SF_OBJECTID and
                             ' SF1_OBJECTID columns are then renamed to the FID_ names that the
                             ' geodatabase Infra_exposure import at 359 carries.
-                            GeoDsetOrg.Tables(GeoDsetOrg.Tables.Count - 1).TableName = "Infra_exposure"
+                            Dim tInfraExp As DataTable = GeoDsetOrg.Tables(GeoDsetOrg.Tables.Count - 1).Copy()
+                            tInfraExp.TableName = "Infra_exposure"
+                            GeoDsetOrg.Tables.Add(tInfraExp)
                             GeoDsetOrg.Tables("Infra_exposure").Columns("SF_OBJECTID").ColumnName = "FID_Hazard_Zone"
                             GeoDsetOrg.Tables("Infra_exposure").Columns("SF1_OBJECTID").ColumnName = "FID_Activity_Zone"
                         Else
@@ -666,14 +670,18 @@ Public Class frmDBSelection
             End If
             Me.Hide()
             Exit Sub
+        Finally
+            ' The geodatabase is closed whether the import succeeds or fails.
+            If GeoDB IsNot Nothing Then
+                GeoDB.Close()
+                GeoDB = Nothing
+            End If
         End Try
     End Sub
     Private Function UpdateDomain_Values(Domain As String, TargetTable As String) As Boolean
         Try
-            ' The target table is emptied before the domain is read, so a failure afterwards
-            ' leaves it empty.
-            ExecuteQuery("Delete * from " + TargetTable)
-
+            ' The target table is emptied only once the domain has been read, so a failure
+            ' leaves it as it was.
             Dim ds As New DataSet()
             Dim sr As New StringReader(GeoDB.GetDomainDefinition(Domain))
             ds.ReadXml(sr)
@@ -683,6 +691,7 @@ Public Class frmDBSelection
             ds.Tables.Item("CodedValue").Columns.Item("Name").ColumnName = "Display"
             Dim dt As New DataTable(TargetTable)
             dt.Merge(ds.Tables.Item("CodedValue"))
+            ExecuteQuery("Delete * from " + TargetTable)
             UpdateDataTable(dt, "Select * from " + TargetTable)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -861,6 +870,12 @@ Public Class frmDBSelection
             End If
         Next
 
+        ' With no c3 hazard the sum and the count are 0, so the expressions below stay valid.
+        If mhz_Calibra_Exp = "" Then
+            mhz_Exposure = "0"
+            mhz_Calibra_Exp = "0"
+        End If
+
         Dim ec5 As String = String.Empty
         Dim ec_Exposure As String = String.Empty
         Dim ec_Calibra_Exp As String = String.Empty
@@ -873,6 +888,12 @@ Public Class frmDBSelection
                 ec_Calibra_Exp &= IIf(ec_Calibra_Exp = "", "", " + ") & "IIf([" & drTemp.Item(0) & "_exposure] Is Not Null,' " & GetHazardName(drTemp.Item("hzd_type")) & ", ','')"
             End If
         Next
+        ' Likewise with no c6 hazard: the sum and the count are 0 and the names empty text.
+        If ec_Exposure = "" Then
+            ec5 = "0"
+            ec_Exposure = "0"
+            ec_Calibra_Exp = "''"
+        End If
         ec_Calibra_Exp = "TRIM(" + ec_Calibra_Exp + ")"
         Dim tmpDrNew As DataRow = Hazard_Master.NewRow
         tmpDrNew(0) = "mhz"
@@ -1019,11 +1040,13 @@ Public Class frmDBSelection
         Return True
     End Function
     Public Shared Function ConvertToDataTable(Of T)(ByVal listData As IList(Of T), ByVal tDT As DataTable) As DataTable
-        ' Each element adds two rows: one from Rows.Add(element) and the blank tRow.
+        ' Each element adds one row, holding its properties in the columns of the same name.
         For Each element As T In listData
             'Create DataRow
             Dim tRow As DataRow = tDT.NewRow
-            tDT.Rows.Add(element)
+            For Each pi As PropertyInfo In GetType(T).GetProperties()
+                If tDT.Columns.Contains(pi.Name) Then tRow(pi.Name) = If(pi.GetValue(element, Nothing), DBNull.Value)
+            Next
             tDT.Rows.Add(tRow)
         Next
 

@@ -33,16 +33,10 @@ Module modGeoDB
                 'Now assign properties to this column
                 Select Case GeoTable.FieldInformation.GetFieldType(Count)
                     Case FieldType.esriFieldTypeGlobalID
-                        ColmI.DataType = GetType(Long)
+                        ' A GlobalID holds GUID text that the geodatabase assigns, so it is neither a
+                        ' number nor counted here.
+                        ColmI.DataType = GetType(String)
                         DataTypeAssign = True
-                        'This lines is very special and usefull
-                        'Meanwhile when a new data row is added and user mistakenly press cancel
-                        'in this case cancel button pressed data row is cleared and because cancel button
-                        'is pressed we need to remove value of ID column and its right,This feature is required
-                        'for GeoDatabase storage so that we could apply binary search to find a record for editing
-                        ColmI.AutoIncrement = True
-                        ColmI.AutoIncrementSeed = 1
-                        ColmI.AutoIncrementStep = 1
                     Case FieldType.esriFieldTypeOID
                         ColmI.DataType = GetType(Long)
                         DataTypeAssign = True
@@ -189,25 +183,24 @@ Module modGeoDB
             Return Data_Table
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return Nothing
+            ' The caller has no table to add, so the error goes on to it.
+            Throw
         End Try
     End Function
     Public Function StoreDataInGeoDB(ByVal GeoDT As Table, ByVal DT As DataTable, ByVal Activity_Zone_ID As String, Optional ByVal pBar As ProgressBar = Nothing) As Boolean
         'This function will store a DataTable into a Geodatabase Table
         Try
-            ' Rows matching the Activity_Zone_ID where clause are deleted first and every row of
-            ' DT is then inserted as new, so the rows for that criteria are replaced rather than
-            ' updated.
-            For Each GDBRow As Row In GeoDT.Search("*", Activity_Zone_ID, RowInstance.RowInstanceRecycling)
-                GeoDT.Delete(GDBRow)
-            Next
+            ' Every row of DT is made into a new row first. Only then are the rows matching the
+            ' Activity_Zone_ID where clause deleted and the new rows inserted, so the rows for that
+            ' criteria are replaced rather than updated, and a failure while making them keeps them.
+            Dim NewRows As New List(Of Row)
             If pBar IsNot Nothing Then
                 pBar.Value = 0
                 pBar.Visible = True
             End If
             Dim Total As Integer
             If DT Is Nothing Then
-                Total = 0
+                Return False
             Else
                 Total = DT.Rows.Count
             End If
@@ -240,10 +233,16 @@ Module modGeoDB
                             Case FieldType.esriFieldTypeDouble
                                 GRow.SetDouble(ColumnName, DR(ColumnName & "_"))
                             Case FieldType.esriFieldTypeSingle
-                                GRow.SetShort(ColumnName, DR(ColumnName & "_"))
+                                GRow.SetFloat(ColumnName, DR(ColumnName & "_"))
                         End Select
                     End If
                 Next
+                NewRows.Add(GRow)
+            Next
+            For Each GDBRow As Row In GeoDT.Search("*", Activity_Zone_ID, RowInstance.RowInstanceRecycling)
+                GeoDT.Delete(GDBRow)
+            Next
+            For Each GRow As Row In NewRows
                 GeoDT.Insert(GRow)
             Next
             Return True
@@ -261,6 +260,7 @@ Module modGeoDB
         ' In Visual Basic "\\" is two backslash characters, not an escaped one, so only doubled
         ' backslashes are removed from the table name.
         tDT = CreateDataTableFromGeoDB(GeoT, GeoDBTableName.Replace("\\", ""), SubFieldsName, Criteria, pBar)
+        GeoT.Close()
         tGeoDset.Tables.Add(tDT)
         Return tGeoDset
     End Function
@@ -271,6 +271,7 @@ Module modGeoDB
     Public Function Check_FeatureClass_Table(ByVal tGeoDB As Esri.FileGDB.Geodatabase, ByVal GeoDBTableName As String) As Boolean
         Try
             Dim GeoT As Table = tGeoDB.OpenTable(GeoDBTableName)
+            GeoT.Close()
             Return True
         Catch ex As FileGDBException
             Return False

@@ -19,6 +19,8 @@ Namespace Esri.FileGDB
         End Sub
         <DllImport(GdalLib)> Friend Function GDALOpenEx(path As String, flags As Integer, drivers As String(), options As IntPtr, siblings As IntPtr) As IntPtr
         End Function
+        <DllImport(GdalLib)> Friend Sub GDALClose(ds As IntPtr)
+        End Sub
         <DllImport(GdalLib)> Friend Function GDALDatasetGetLayerByName(ds As IntPtr, name As String) As IntPtr
         End Function
         <DllImport(GdalLib)> Friend Function GDALDatasetGetFieldDomainNames(ds As IntPtr, options As IntPtr) As IntPtr

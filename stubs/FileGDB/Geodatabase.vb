@@ -21,6 +21,11 @@ Namespace Esri.FileGDB
             Return New Geodatabase(ds)
         End Function
 
+        ''' <summary>Closes the .gdb folder, with its tables; it is not used afterwards.</summary>
+        Public Sub Close()
+            GDALClose(Handle)
+        End Sub
+
         ''' <summary>
         ''' The table or feature class of that name, which may start with backslashes ("\\Adm0").
         ''' The case of the name does not matter. A missing table throws FileGDBException.

@@ -68,6 +68,10 @@ Namespace Esri.FileGDB
             OGR_F_SetFieldInteger(Handle, Index(name), value)
         End Sub
 
+        Public Sub SetFloat(name As String, value As Single)
+            OGR_F_SetFieldDouble(Handle, Index(name), value)
+        End Sub
+
         Public Sub SetString(name As String, value As String)
             OGR_F_SetFieldString(Handle, Index(name), value)
         End Sub

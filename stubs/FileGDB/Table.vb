@@ -48,6 +48,10 @@ Namespace Esri.FileGDB
             OGR_L_SyncToDisk(Layer)
         End Sub
 
+        ''' <summary>Nothing to release: a GDAL layer belongs to the geodatabase and closes with it.</summary>
+        Public Sub Close()
+        End Sub
+
         Public Sub Delete(row As Row)
             CPLErrorReset()
             If OGR_L_DeleteFeature(Layer, OGR_F_GetFID(row.Handle)) <> 0 Then Throw Failure("The row could not be deleted.", E_FAIL)

@@ -46,6 +46,16 @@
         Assert.AreEqual(2, OpenDataTable("T", "Select * from WMP").Rows.Count)
     End Sub
 
+    <Test> Public Sub CompressingOverALargerFileGivesAWholeArchive()
+        Dim Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "caltetro-gzip")).FullName
+        File.WriteAllText(Path.Combine(Folder, "a.txt"), "abc")
+        File.WriteAllText(Path.Combine(Folder, "a.gz"), New String("x"c, 1000))
+        Backup_Restore.CompressFile(Path.Combine(Folder, "a.txt"), Path.Combine(Folder, "a.gz"))
+        ' The gzip trailer ends with the original size.
+        Dim Gz As Byte() = File.ReadAllBytes(Path.Combine(Folder, "a.gz"))
+        Assert.AreEqual(3, BitConverter.ToInt32(Gz, Gz.Length - 4))
+    End Sub
+
     <Test> Public Sub GooglesEncodedPolylineDecodesToItsPoints()
         Dim Points As List(Of GIS_Ext_Function.LatLng) = GIS_Ext_Function.DecodePolylineTo_List("_p~iF~ps|U_ulLnnqC_mqNvxq`@")
         Assert.AreEqual({38.5, 40.7, 43.252}, Points.Select(Function(P) P.Lat).ToArray())

@@ -65,6 +65,57 @@
         Assert.IsTrue(Messages(1).StartsWith("Physical exposure of Infrastructure has not calculated"))
         Assert.IsFalse(GeoDsetOrg.Tables("settlement").Columns.Contains("LatY"))
         Assert.IsTrue(Messages.Last().StartsWith("CALTETRO data file has been stored"), String.Join(vbLf, Messages))
+        ' The hazard zones are kept beside the exposure made of them.
+        Assert.AreEqual(4, GeoDsetOrg.Tables("Hazard_Zones").Rows.Count)
+    End Sub
+
+    <Test> Public Sub AGeodatabaseWithoutAnyC3HazardIsScored()
+        Import(Work, "--eqk-only", True)
+        Assert.IsTrue(Messages.Last().StartsWith("CALTETRO data file has been stored"), String.Join(vbLf, Messages))
+        Assert.AreEqual(3, GeoDsetOrg.Tables("settlement").Rows.Count)
+    End Sub
+
+    <Test> Public Sub ACancelledFolderDialogImportsNothing()
+        ' The folder that the dialog offers holds a geodatabase.
+        Dim Folder As String = Path.Combine(Application.StartupPath, "..", "..", "Database")
+        Directory.CreateDirectory(Folder)
+        Directory.Move(MakeGdb(Folder), Path.Combine(Folder, "CALTETRO_July15_FI.gdb"))
+        Try
+            Dim Frm As New frmDBSelection
+            Frm.Show()
+            Frm.rbGeoDB.Checked = True
+            Frm.btnLoadDB.PerformClick()
+        Finally
+            Directory.Delete(Folder, True)
+        End Try
+        Assert.AreEqual(0, OpenDataTable("T", "Select * from settlement").Rows.Count, String.Join(vbLf, Messages))
+    End Sub
+
+    <Test> Public Sub AStoreThatFailsKeepsTheRows()
+        Dim T As Esri.FileGDB.Table = Esri.FileGDB.Geodatabase.Open(MakeGdb(Work)).OpenTable("\\hazard_zone")
+        Dim DT As New DataTable
+        DT.Columns.Add("no_field_")
+        DT.Rows.Add("x")
+        Assert.IsFalse(StoreDataInGeoDB(T, DT, "hzd_type='lds'"))
+        Assert.AreEqual(1, T.Search("*", "hzd_type='lds'", Esri.FileGDB.RowInstance.RowInstanceRecycling).Count)
+    End Sub
+
+    <Test> Public Sub AStoreKeepsTheFractionOfAFloatField()
+        File.WriteAllText(Path.Combine(Work, "w.csv"), "id,wt" & vbLf & "1,1")
+        File.WriteAllText(Path.Combine(Work, "w.csvt"), "Integer,Real(Float32)")
+        Process.Start(New ProcessStartInfo("ogr2ogr", "-f OpenFileGDB w.gdb w.csv") With {.WorkingDirectory = Work, .UseShellExecute = False}).WaitForExit()
+        Dim T As Esri.FileGDB.Table = Esri.FileGDB.Geodatabase.Open(Path.Combine(Work, "w.gdb")).OpenTable("w")
+        Dim DT As New DataTable
+        DT.Columns.Add("wt_", GetType(Single)).Table.Rows.Add(2.5F)
+        Assert.IsTrue(StoreDataInGeoDB(T, DT, ""))
+        Assert.AreEqual(2.5F, T.Search("*", "", Esri.FileGDB.RowInstance.RowInstanceRecycling).Single()("wt"))
+    End Sub
+
+    <Test> Public Sub ConvertToDataTableCopiesEachObjectIntoOneRow()
+        Dim DT As New DataTable
+        DT.Columns.Add("Name")
+        frmDBSelection.ConvertToDataTable({New With {.Name = "a"}, New With {.Name = "b"}}.ToList(), DT)
+        Assert.AreEqual({"a", "b"}, DT.Rows.Cast(Of DataRow).Select(Function(R) R("Name")).ToArray())
     End Sub
 
     <Test> Public Sub AServerBaseImportTakesTheDomainsAndAddsMissingColumns()
