@@ -67,9 +67,9 @@ Module MsWords
 
             PercentExposed = .Select("dorvomex_id=" & DORVOMEX_IDs)(0)("mhz_risk")
             Dim TotalTips As Integer = .Rows.Count
-            ' Counts settlement rows whose mhz_risk is at least this village's, the village itself
-            ' included, then adds one. With three such rows the value is 4.
-            Dim VillageRankFromTop As Integer = .Select("mhz_risk" & ">=" & PercentExposed, "mhz_risk").Length + 1
+            ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
+            ' Village_Priority_Rank is numbered on import. Three riskier villages give 4.
+            Dim VillageRankFromTop As Integer = Array.IndexOf(.Select("dorvomex_id is not null", "mhz_risk desc"), .Select("dorvomex_id=" & DORVOMEX_IDs)(0)) + 1
             Dim VillageAdmin As DataRow = .Select("dorvomex_id=" & DORVOMEX_IDs)(0)
             Dim UpdatedRow As DataRow = UpdDset.Tables("settlement").Select("dorvomex_id=" & DORVOMEX_IDs)(0)
             Dim VPop As Long = 0
@@ -433,9 +433,10 @@ Module MsWords
             MyDoc.Save()
             Application.DoEvents()
             ' The PDF sits beside the .docx under the same name. Every ".docx" in the path is
-            ' removed, not only the extension. OpenDocuments is passed as OpenAfterExport, so it
-            ' decides whether the PDF opens once written; Word itself stays hidden.
-            MyDoc.ExportAsFixedFormat(SavePath.Replace(".docx", "") & ".pdf", Word.WdExportFormat.wdExportFormatPDF, OpenDocuments, Word.WdExportOptimizeFor.wdExportOptimizeForOnScreen, Word.WdExportRange.wdExportAllDocument, 1, 1, Word.WdExportItem.wdExportDocumentContent, False, True, Word.WdExportCreateBookmarks.wdExportCreateNoBookmarks, True, True, False)
+            ' removed, not only the extension. It is written only when ExportToPDF is True.
+            ' OpenDocuments is passed as OpenAfterExport, so it decides whether the PDF opens once
+            ' written; Word itself stays hidden.
+            If ExportToPDF Then MyDoc.ExportAsFixedFormat(SavePath.Replace(".docx", "") & ".pdf", Word.WdExportFormat.wdExportFormatPDF, OpenDocuments, Word.WdExportOptimizeFor.wdExportOptimizeForOnScreen, Word.WdExportRange.wdExportAllDocument, 1, 1, Word.WdExportItem.wdExportDocumentContent, False, True, Word.WdExportCreateBookmarks.wdExportCreateNoBookmarks, True, True, False)
             MyDoc.Close()
             oWord.Quit()
 
@@ -468,9 +469,9 @@ Module MsWords
 
             PercentExposed = .Select("dorvomex_id=" & DORVOMEX_IDs)(0)("mhz_risk")
             Dim TotalTips As Integer = .Rows.Count
-            ' Counts settlement rows whose mhz_risk is at least this village's, the village itself
-            ' included, then adds one. With three such rows the rank is 4.
-            Dim VillageRankFromTop As Integer = .Select("mhz_risk" & ">=" & PercentExposed, "mhz_risk").Length + 1
+            ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
+            ' Village_Priority_Rank is numbered on import. Three riskier villages give 4.
+            Dim VillageRankFromTop As Integer = Array.IndexOf(.Select("dorvomex_id is not null", "mhz_risk desc"), .Select("dorvomex_id=" & DORVOMEX_IDs)(0)) + 1
             Dim VillageAdmin As DataRow = .Select("dorvomex_id=" & DORVOMEX_IDs)(0)
             Dim UpdatedRow As DataRow = UpdDset.Tables("settlement").Select("dorvomex_id=" & DORVOMEX_IDs)(0)
             Dim VPop As Long = 0
@@ -790,7 +791,7 @@ Module MsWords
             oWord.Application.Selection.GoTo(Word.WdGoToItem.wdGoToPage, , , "0")
             MyDoc.Save()
             Application.DoEvents()
-            MyDoc.ExportAsFixedFormat(SavePath.Replace(".docx", "") & ".pdf", Word.WdExportFormat.wdExportFormatPDF, OpenDocuments, Word.WdExportOptimizeFor.wdExportOptimizeForOnScreen, Word.WdExportRange.wdExportAllDocument, 1, 1, Word.WdExportItem.wdExportDocumentContent, False, True, Word.WdExportCreateBookmarks.wdExportCreateNoBookmarks, True, True, False)
+            If ExportToPDF Then MyDoc.ExportAsFixedFormat(SavePath.Replace(".docx", "") & ".pdf", Word.WdExportFormat.wdExportFormatPDF, OpenDocuments, Word.WdExportOptimizeFor.wdExportOptimizeForOnScreen, Word.WdExportRange.wdExportAllDocument, 1, 1, Word.WdExportItem.wdExportDocumentContent, False, True, Word.WdExportCreateBookmarks.wdExportCreateNoBookmarks, True, True, False)
             MyDoc.Close()
             oWord.Quit()
 

@@ -71,12 +71,12 @@ Public Class frmIndices
         ' Risk colours always use the mhz scale, whichever hazard is chosen in cmbHazard. Any
         ' other value, including null, paints the name black.
         For Each row As DataGridViewRow In Me.dgvVC.Rows
-            If row.Cells("mhz_risk_Scale").Value = "High" Then
+            If Convert.ToString(row.Cells("mhz_risk_Scale").Value) = "High" Then
                 row.Cells("stlmnt_n_en").Style.BackColor = Color.Red
                 row.Cells("stlmnt_n_en").Style.ForeColor = Color.White
-            ElseIf row.Cells("mhz_risk_Scale").Value = "Medium" Then
+            ElseIf Convert.ToString(row.Cells("mhz_risk_Scale").Value) = "Medium" Then
                 row.Cells("stlmnt_n_en").Style.BackColor = Color.Yellow
-            ElseIf row.Cells("mhz_risk_Scale").Value = "Low" Then
+            ElseIf Convert.ToString(row.Cells("mhz_risk_Scale").Value) = "Low" Then
                 row.Cells("stlmnt_n_en").Style.BackColor = Color.GreenYellow
             Else
                 row.Cells("stlmnt_n_en").Style.BackColor = Color.Black
@@ -225,11 +225,10 @@ Public Class frmIndices
             Me.dgvVC.AutoGenerateColumns = True
             Me.VCTB.DataSource = GeoDsetOrg
             Me.VCTB.DataMember = GeoDsetOrg.Tables("Settlement").TableName
+            Me.dgvVC.DataSource = Me.VCTB
             If Me.dgvVC.Columns("SHAPE") IsNot Nothing Then
                 Me.dgvVC.Columns("SHAPE").Visible = False
             End If
-
-            Me.dgvVC.DataSource = Me.VCTB
 
             'Set Filter Popup for datagridview
             AddHandler_Into_DGV(Me.dgvVC)
@@ -465,6 +464,16 @@ Public Class frmIndices
 
     End Sub
 
+    Private Sub frmIndices_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' The shared tables outlive the form, so the validation attached in Indices_Load is
+        ' detached here. A table that is gone by now is skipped.
+        On Error Resume Next
+        RemoveHandler GeoDsetOrg.Tables("activity_Zone").ColumnChanged, AddressOf Column_Changed
+        RemoveHandler GeoDsetOrg.Tables("activity_Zone").ColumnChanging, AddressOf Column_Changing
+        RemoveHandler GeoDsetOrg.Tables("living_Zone").ColumnChanged, AddressOf Column_Changed
+        RemoveHandler GeoDsetOrg.Tables("living_Zone").ColumnChanging, AddressOf Column_Changing
+    End Sub
+
     Private Sub Column_Changing(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
         ' This holds only the last value being changed, as text, and is valid just for the change
         ' in progress.
@@ -528,7 +537,6 @@ Public Class frmIndices
 
                     ColumnValue += ", Min " & SourceDT.Compute("MIN([" + CurCulumn + "])", "")
                     ColumnValue += ", Max " & SourceDT.Compute("MAX([" + CurCulumn + "])", "")
-                    ColumnValue += ")"
                 Case Else
                     ColumnValue += ", Sum " & SourceDT.Compute("SUM([" + CurCulumn + "])", "")
                     ColumnValue += ", Min " & SourceDT.Compute("MIN([" + CurCulumn + "])", "")
@@ -654,7 +662,6 @@ Public Class frmIndices
                                 ' A null VisibleField is stored back as True.
                                 If rw("VisibleField") Is DBNull.Value Then rw("VisibleField") = True
                                 If VisibleAllColumns = False Then objColumn.Visible = rw("VisibleField")
-                                objColumn.Visible = rw("VisibleField")
 
                                 If rw("DataType") = "System.Double" Or rw("DataType") = "Double" Then
                                     ' "0.00##" shows 2 to 4 decimals: 2 as "2.00" and 3.14159 as
@@ -859,6 +866,8 @@ Public Class frmIndices
                 ' The rows read here are the ones left after the filter set above.
                 Filter = Filter & "," & rw.Cells("DORVOMEX_ID").Value
             Next
+            ' No settlement left gives "DORVOMEX_ID=0", which matches no zone.
+            If Filter = "" Then Filter = ",0"
             Filter = Filter.Substring(1, Filter.Length - 1)
             ' Example: ids 5 and 7 give "DORVOMEX_ID=5 OR DORVOMEX_ID=7". The values are unquoted,
             ' so the key must be numeric.
@@ -922,8 +931,7 @@ Public Class frmIndices
         If Me.dgvVC.SelectedRows.Count > 0 Then
             Dim SelectedFolder As String
             Dim Chk As Object
-            Me.fldBrowse.ShowDialog()
-            SelectedFolder = Me.fldBrowse.SelectedPath
+            If Me.fldBrowse.ShowDialog() = Windows.Forms.DialogResult.OK Then SelectedFolder = Me.fldBrowse.SelectedPath
 
             If String.IsNullOrEmpty(SelectedFolder) = False Then
                 Chk = MessageBox.Show("Do you want to open reports once it prepare?", "Question", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -936,9 +944,8 @@ Public Class frmIndices
                     ' 21, about 45.7.
                     Me.SetPercentages((row.Index * 100) / Me.dgvVC.SelectedRows.Count - 1 - 20)
                 Next
+                MessageBox.Show("The reports has been prepared and stored at desired location.", "Intimation", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
-
-            MessageBox.Show("The reports has been prepared and stored at desired location.", "Intimation", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show("Kindly select atleast one row from the village/settlement table in order to export data into Ms word / PDF file.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If
@@ -1158,6 +1165,7 @@ Public Class frmIndices
         If tabIndices.SelectedTab.Text = "Modification Summary" And dgvModificationColorSet = False Then
             SetColorOndgvModification()
             dgvModificationColorSet = True
+            If dgvModification.Columns("Information (Field Description)").Frozen = False Then dgvModification.Columns("Information (Field Description)").Frozen = True
         ElseIf tabIndices.SelectedTab.Text = "Activity Zone" Then
 
             If dgvAZ.Columns("az_n_en").Frozen = False Then dgvAZ.Columns("az_n_en").Frozen = True

@@ -165,6 +165,9 @@ Friend Class MyDGV
                     ElseIf DragDropType = 1 Then
                         Dim abc As DragDropEffects = Me.DoDragDrop(Me.Rows(DragDropSourceIndex), DragDropEffects.Move)
                     End If
+                    ' The drag is over, dropped or cancelled, so the drop marker goes.
+                    DragDropCurrentIndex = -1
+                    Me.Invalidate()
 
                 End If
             End If
@@ -216,10 +219,10 @@ Friend Class MyDGV
                             If Me.Rows(i).Cells(DragDropSourceIndex).Value IsNot Nothing Then DragDropColumnCellValue(i) = Me.Rows(i).Cells(DragDropSourceIndex).Value
                         Next
                         ' The cell values are copied out before RemoveAt, because removing the
-                        ' column discards its cells. A fresh column built from the cell template
-                        ' is inserted in its place.
+                        ' column discards its cells. A copy of the column, with its width, name
+                        ' and type, is inserted in its place.
                         Me.Columns.RemoveAt(DragDropSourceIndex)
-                        Me.Columns.Insert(DragDropTargetIndex, New DataGridViewColumn(DragDropColumn.CellTemplate))
+                        Me.Columns.Insert(DragDropTargetIndex, DragDropColumn.Clone())
                         ' The original header cell is reused so the header text moves with the
                         ' column.
                         Me.Columns(DragDropTargetIndex).HeaderCell = DragDropColumn.HeaderCell
@@ -264,15 +267,17 @@ Friend Class MyDGV
             If DragDropType = 0 Then
 
                 If e.ColumnIndex = DragDropCurrentIndex AndAlso DragDropCurrentIndex < Me.ColumnCount - 1 Then
-                    Dim dropholder As Pen = New Pen(Color.Red, 1)
-                    ' The line sits one pixel left of the hovered column, on the insertion edge.
-                    e.Graphics.DrawLine(dropholder, e.CellBounds.Left - 1, e.CellBounds.Top, e.CellBounds.Left - 1, e.CellBounds.Bottom)
+                    Using dropholder As Pen = New Pen(Color.Red, 1)
+                        ' The line sits one pixel left of the hovered column, on the insertion edge.
+                        e.Graphics.DrawLine(dropholder, e.CellBounds.Left - 1, e.CellBounds.Top, e.CellBounds.Left - 1, e.CellBounds.Bottom)
+                    End Using
                 End If
             ElseIf DragDropType = 1 Then
 
                 If e.RowIndex = DragDropCurrentIndex AndAlso DragDropCurrentIndex < Me.RowCount - 1 Then
-                    Dim dropholder As Pen = New Pen(Color.Red, 1)
-                    e.Graphics.DrawLine(dropholder, e.CellBounds.Left, e.CellBounds.Top - 1, e.CellBounds.Right, e.CellBounds.Top - 1)
+                    Using dropholder As Pen = New Pen(Color.Red, 1)
+                        e.Graphics.DrawLine(dropholder, e.CellBounds.Left, e.CellBounds.Top - 1, e.CellBounds.Right, e.CellBounds.Top - 1)
+                    End Using
                 End If
             End If
         End If

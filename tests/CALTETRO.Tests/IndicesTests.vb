@@ -82,4 +82,38 @@ Imports System.Reflection
         Assert.AreEqual("Enable Editing", Frm.btnCalculation.Text)
         Assert.Less(GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk"), Risk)
     End Sub
+
+    <Test> Public Sub ASettlementWithoutARiskScaleIsPaintedBlack()
+        Dim Frm As frmIndices = OpenIndices()
+        With GeoDsetOrg.Tables("settlement").Columns("mhz_Risk_Scale")
+            .Expression = "" : .ReadOnly = False
+        End With
+        GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk_Scale") = DBNull.Value
+        GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, {EventArgs.Empty})
+        Dim Row As DataGridViewRow = Frm.dgvVC.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells("dorvomex_id").Value = 110101)
+        Assert.AreEqual(Drawing.Color.Black, Row.Cells("stlmnt_n_en").Style.BackColor)
+    End Sub
+
+    <Test> Public Sub AHiddenFieldIsShownWhenAllColumnsAreShown()
+        DBManageDset.Tables("DB_Management").Select("Tables='settlement' AND Field_Name='Total_Population'")(0)("VisibleField") = False
+        VisibleAllColumns = True
+        Assert.IsTrue(OpenIndices().dgvVC.Columns("Total_Population").Visible)
+    End Sub
+
+    <Test> Public Sub AColumnDraggedToANewPlaceKeepsItsSettings()
+        Dim Grid As New MyDataGridView.MyDGV
+        Dim Frm As New Form
+        Frm.Controls.Add(Grid)
+        Frm.Show()
+        With Grid.Columns(1)
+            .Name = "Moved" : .Width = 150 : .ValueType = GetType(Integer)
+        End With
+        Grid.Rows(0).Cells(1).Value = 7
+        Dim Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        GetType(MyDataGridView.MyDGV).GetField("DragDropSourceIndex", Flags).SetValue(Grid, 1)
+        Dim Target As Drawing.Rectangle = Grid.GetCellDisplayRectangle(3, -1, False)
+        Dim At As Drawing.Point = Grid.PointToScreen(New Drawing.Point(Target.X + 5, Target.Y + 5))
+        GetType(MyDataGridView.MyDGV).GetMethod("OnDragDrop", Flags).Invoke(Grid, {New DragEventArgs(New DataObject(), 0, At.X, At.Y, DragDropEffects.Move, DragDropEffects.Move)})
+        Assert.AreEqual({"Moved", 150, GetType(Integer), 7}, {Grid.Columns(3).Name, Grid.Columns(3).Width, Grid.Columns(3).ValueType, Grid.Rows(0).Cells(3).Value})
+    End Sub
 End Class

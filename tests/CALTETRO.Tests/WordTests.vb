@@ -22,6 +22,17 @@ Imports W = DocumentFormat.OpenXml.Wordprocessing
         CheckProfile(Docx(0), 110101)
     End Sub
 
+    <Test> Public Sub TheOlderProfileRanksTheRiskiestVillageFirst()
+        With GeoDsetOrg.Tables("settlement").Columns("mhz_Risk")
+            .Expression = "" : .ReadOnly = False
+        End With
+        GeoDsetOrg.Tables("settlement").Select("dorvomex_id=110101")(0)("mhz_Risk") = 0.5
+        MsWords.Export_Data_IntoWord_Old_Before2021(GeoDsetOrg, GeoDsetUpd, 110101, Path.Combine(Work, "profiles"), False)
+        Using Doc As WordprocessingDocument = WordprocessingDocument.Open(Directory.GetFiles(Path.Combine(Work, "profiles"), "*.docx")(0), False)
+            StringAssert.Contains("come at number 1 priority ranking out of the 3 assessed villages", Doc.MainDocumentPart.Document.Body.InnerText)
+        End Using
+    End Sub
+
     ' The tables of the profile hold the settlement's values from GeoDsetOrg and GeoDsetUpd, and the PDF lies beside it.
     Private Sub CheckProfile(ByVal Docx As String, ByVal ID As Integer)
         Dim Org As DataRow = GeoDsetOrg.Tables("settlement").Select("dorvomex_id=" & ID)(0)
