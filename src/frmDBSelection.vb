@@ -34,7 +34,7 @@ Public Class frmDBSelection
 
 
                     ' Server_Base refreshes the master lookup tables from the geodatabase's
-                    ' coded-value domains before they are loaded at 259.
+                    ' coded-value domains before they are loaded below.
                     If AppType = AppTypes.Server_Base Then
                         UpdateDomain_Values("infrastructure_rank", "InfraRank_Master")
                         UpdateDomain_Values("dist_from_center", "Admin_Distance")
@@ -149,7 +149,7 @@ Public Class frmDBSelection
                         Else
                             ' No skips the calculation but still needs an az_phyExp table, because
                             ' Add_Data_Into_DBManagement builds Hazard_Master from it. Selecting
-                            ' dorvomex_id=0, a value the import filter at 333 excludes, loads the
+                            ' dorvomex_id=0, a value the AZ_PhyExp import filter excludes, loads the
                             ' local table's schema.
                             OpenDataSet("az_phyExp", "Select * from az_phyExp where dorvomex_id=0", GeoDsetOrg)
                             ProBar.Value += 1
@@ -180,7 +180,7 @@ Public Class frmDBSelection
                             ' As with AZ_PhyExp, a copy of the last table in GeoDsetOrg (here, after
                             ' the Infrastructure import) becomes Infra_exposure. Its SF_OBJECTID and
                             ' SF1_OBJECTID columns are then renamed to the FID_ names that the
-                            ' geodatabase Infra_exposure import at 359 carries.
+                            ' geodatabase Infra_exposure import carries.
                             Dim tInfraExp As DataTable = GeoDsetOrg.Tables(GeoDsetOrg.Tables.Count - 1).Copy()
                             tInfraExp.TableName = "Infra_exposure"
                             GeoDsetOrg.Tables.Add(tInfraExp)
@@ -200,8 +200,8 @@ Public Class frmDBSelection
                     lblStatus.Text = "Managing data..."
                     ProBar.Value = 2
                     Application.DoEvents()
-                    ' The SQL at 448 and 464 and BuildAZDataTable look these tables up by the new
-                    ' names, and the write loop at 425 writes each table under its name.
+                    ' The zone queries below and BuildAZDataTable look these tables up by the new
+                    ' names, and the write loop below writes each table under its name.
                     GeoDsetOrg.Tables("Activity_Zone_Info").TableName = "vuln_param_stlmnt"
                     GeoDsetOrg.Tables("Living_Zone_Info").TableName = "vuln_param_lz"
 
@@ -300,7 +300,7 @@ Public Class frmDBSelection
 
                     ' Both a and c (through c.*) supply dorvomex_id, so the result holds
                     ' table-qualified copies. The exposure copy is dropped and the activity zone
-                    ' copy renamed, so the primary key at 519 can find dorvomex_id.
+                    ' copy renamed, so the primary key below can find dorvomex_id.
                     GeoDsetOrg.Tables("activity_zone").Columns.Remove("c.dorvomex_id")
                     GeoDsetOrg.Tables("activity_zone").Columns("a.dorvomex_id").ColumnName = "dorvomex_id"
 
@@ -377,9 +377,9 @@ Public Class frmDBSelection
 
                     If GeoDsetOrg.Relations("az_lz") Is Nothing Then
                         ' Only az_lz enforces constraints. It needs unique
-                        ' activity_zone.dorvomex_id (its primary key at 519) and a parent for
-                        ' every living zone; the INNER JOIN to activity_zone at 464 guarantees the
-                        ' parent.
+                        ' activity_zone.dorvomex_id (its primary key) and a parent for every
+                        ' living zone; the living_zone query's INNER JOIN to activity_zone
+                        ' guarantees the parent.
                         GeoDsetOrg.Relations.Add("az_lz", GeoDsetOrg.Tables("activity_zone").Columns("dorvomex_id"), GeoDsetOrg.Tables("living_zone").Columns("dorvomex_id"), True)
                     End If
 
@@ -417,7 +417,7 @@ Public Class frmDBSelection
                         If GeoDsetOrg.Tables("Activity_Zone").Columns.Contains(DbRow("Field_Name")) = False Then
                             If DbRow("ExecuteScript") Is DBNull.Value Then
                                 ' This writes "" back into the master DB_Management row itself,
-                                ' and that table is serialized into the saved file at 905.
+                                ' and that table is serialized into the saved file by Save_Dataset.
                                 DbRow("ExecuteScript") = ""
                             End If
                             AddField_InDataSet(GeoDsetOrg.Tables("Activity_Zone"), DbRow("Field_Name"), DbRow("DataType"), 0, DbRow("ExecuteScript"))
@@ -496,8 +496,8 @@ Public Class frmDBSelection
                     Dim ScoreCounter As Integer
                     ' Rank 1 goes to the highest mhz_risk. Tied risks keep the order Select
                     ' returns, and rows with null dorvomex_id get no rank. Village_Priority_Rank
-                    ' is registered at 1029 with an empty expression, so it is a plain column
-                    ' filled here.
+                    ' is registered by Add_Data_Into_DBManagement with an empty expression, so
+                    ' it is a plain column filled here.
                     For Each dmRows As DataRow In GeoDsetOrg.Tables.Item("settlement").Select("dorvomex_id is not null", "mhz_risk desc")
                         rowCounter += 1
                         dmRows.Item("Village_Priority_Rank") = rowCounter
@@ -520,7 +520,7 @@ Public Class frmDBSelection
                                     tmpDr("DisplayName") = tmpColumn.ColumnName
                                 End If
                                 tmpDr("InfoType") = "Scores"
-                                ' ScoreCounter is shared with the CScr loop at 686, so numbering
+                                ' ScoreCounter is shared with the CScr loop below, so numbering
                                 ' continues across both. The third new entry gets "BScr03". Format
                                 ' "00" keeps string order only up to 99.
                                 tmpDr("SortOrder") = "BScr" + Format(ScoreCounter, "00")
@@ -803,10 +803,10 @@ Public Class frmDBSelection
     Public Function Save_Dataset(tDset As DataSet, FilePath As String) As DataSet
         Dim tDT As New DataTable("tDT")
         Application.DoEvents()
-        ' MainDset is empty on the first save after a geodatabase import (reset at 235). That save
-        ' writes all four parts: OrgData is the original data, UpdData is a copy passed through
-        ' update_DsetForFocusIntervention, then PreData and MasterDB. Later saves replace only
-        ' UpdData.
+        ' MainDset is empty on the first save after a geodatabase import (reset in
+        ' btnLoadDB_Click). That save writes all four parts: OrgData is the original data, UpdData
+        ' is a copy passed through update_DsetForFocusIntervention, then PreData and MasterDB.
+        ' Later saves replace only UpdData.
         If MainDset.Tables.Count = 0 Then
             AddField_InDataSet(tDT, "OrgData", "System.String")
             AddField_InDataSet(tDT, "UpdData", "System.String")
@@ -881,7 +881,7 @@ Public Class frmDBSelection
         Dim ec_Calibra_Exp As String = String.Empty
         For Each drTemp As DataRow In Hazard_Master.Rows
             ' The same sum and count are built over the c6 set. ec_Calibra_Exp also joins the
-            ' exposed hazard names into text such as " Flood, ", trimmed at 958.
+            ' exposed hazard names into text such as " Flood, ", trimmed below.
             If "c6ava,c6cun,c6cyc,c6dbf,c6eqk,c6flf,c6fld,c6lds,c6rem,c6rkf,c6tsu".Contains(drTemp.Item(0)) Then
                 ec5 &= IIf(ec5 = "", "", " + ") & "IIf([" & drTemp.Item(0) & "_exposure] Is Not Null and [c6" & drTemp.Item(0) & "] <> -1 , [c6" & drTemp.Item(0) & "], 0)"
                 ec_Exposure &= IIf(ec_Exposure = "", "", " + ") & "IIf([" & drTemp.Item(0) & "_exposure] Is Not Null, 1, 0)"
@@ -1026,7 +1026,7 @@ Public Class frmDBSelection
             Next
         Next
 
-        ' fir is appended after FocusIntIndex (982) has been built, so it only affects TotHazard
+        ' fir is appended after FocusIntIndex has been built, so it only affects TotHazard
         ' and Hazard_Name.
         If Hazard_Master.Select("hzd_type='fir'").Length > 0 Then
             ec_Calibra_Exp += " + IIf([fir_exposure] Is Not Null,' Fire, ','')"
