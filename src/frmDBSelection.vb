@@ -3,10 +3,7 @@ Imports System.Reflection
 Imports Esri.FileGDB
 Public Class frmDBSelection
     Dim GeoDB As Geodatabase
-    Dim GeoTB As Table
-    Dim az_phyExp, lz_pop_exp As Table
     Dim FrmMeMdi As FrmMain
-    Dim AnalysisTB As DataTable
     Private IsDataValidationPossible As Boolean = False
     Private Sub btnLoadDB_Click(sender As Object, e As EventArgs) Handles btnLoadDB.Click
         Try
@@ -433,8 +430,6 @@ Public Class frmDBSelection
                         If GeoDsetOrg.Tables("Activity_Zone").Columns.Item(DbRow("Field_Name")).DataType = GetType(Int16) Then
                             GeoDsetOrg.Tables("Activity_Zone").Columns.Item(DbRow("Field_Name")).DefaultValue = 0
                         End If
-
-                        Dim SimpleQuerySelecction As String = String.Empty
                     Next
 
                     ProBar.Value += 2
@@ -460,8 +455,6 @@ Public Class frmDBSelection
                         If GeoDsetOrg.Tables("living_Zone").Columns.Item(DbRow("Field_Name")).DataType = GetType(Int16) Then
                             GeoDsetOrg.Tables("living_Zone").Columns.Item(DbRow("Field_Name")).DefaultValue = 0
                         End If
-
-                        Dim SimpleQuerySelecctionlz As String = String.Empty
                     Next
 
                     ProBar.Value += 2
@@ -488,8 +481,6 @@ Public Class frmDBSelection
                         If GeoDsetOrg.Tables("settlement").Columns.Item(DbRow("Field_Name")).DataType = GetType(Int16) Then
                             GeoDsetOrg.Tables("settlement").Columns.Item(DbRow("Field_Name")).DefaultValue = 0
                         End If
-
-                        Dim SimpleQuerySelecctionSet As String = String.Empty
                     Next
 
                     Dim rowCounter As Integer = 0
@@ -849,7 +840,7 @@ Public Class frmDBSelection
         Application.DoEvents()
     End Function
     Function Add_Data_Into_DBManagement() As Boolean
-        Dim Dt_Forumla, Df_Scores, Dsp_az, DsP_LZ, DsP_Set As String
+        Dim Dt_Forumla, Df_Scores, Dsp_az As String
 
         Dim Hazard_Master As New DataTable("Hazard_Master")
         ' Hazard_Master holds one row per distinct hzd_type in AZ_PhyExp. In non-seismic mode eqk
@@ -903,7 +894,7 @@ Public Class frmDBSelection
         Hazard_Master.Rows.InsertAt(tmpDrNew, 0)
         AddField_InDataSet(Hazard_Master, "Hazard_Name", "System.String")
 
-        Dim Main_AZ, Main_LZ, Main_Settle As String
+        Dim Main_AZ As String
         Main_AZ = "Activity_Zone,Living_Zone,settlement"
         Dt_Forumla = String.Empty
         Df_Scores = String.Empty
