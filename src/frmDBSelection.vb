@@ -894,8 +894,8 @@ Public Class frmDBSelection
         Hazard_Master.Rows.InsertAt(tmpDrNew, 0)
         AddField_InDataSet(Hazard_Master, "Hazard_Name", "System.String")
 
-        Dim Main_AZ As String
-        Main_AZ = "Activity_Zone,Living_Zone,settlement"
+        Dim ScoredTables As String
+        ScoredTables = "Activity_Zone,Living_Zone,settlement"
         Dt_Forumla = String.Empty
         Df_Scores = String.Empty
         Dsp_az = String.Empty
@@ -921,7 +921,7 @@ Public Class frmDBSelection
 
         For Each drTemp As DataRow In Hazard_Master.Rows
             drTemp("Hazard_Name") = GetHazardName(drTemp.Item("hzd_type"))
-            For Each tmpTable As String In Main_AZ.Split(",")
+            For Each tmpTable As String In ScoredTables.Split(",")
                 Dim tmp_Exp As String = IIf(tmpTable = "Living_Zone", "Parent(az_lz).", "") & IIf(tmpTable = "settlement", "child(set_az).", "")
 
                 If drTemp.Item("hzd_type") = "mhz" And tmpTable = "Activity_Zone" Then
