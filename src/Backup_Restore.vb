@@ -53,7 +53,6 @@ Module Backup_Restore
         If Not IO.Directory.Exists(Dir) Then
             IO.Directory.CreateDirectory(Dir)
         End If
-        Dim tableSchema = New OleDb.OleDbSchemaGuid
         Dim tablesTable As New DataTable
 
         ' The fourth restriction is TABLE_TYPE, so views and system tables are excluded.
@@ -117,7 +116,6 @@ Module Backup_Restore
 
         ConOpen()
 
-        Dim tableSchema = New OleDb.OleDbSchemaGuid
         Dim tablesTable As New DataTable
 
         tablesTable = DBConn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
