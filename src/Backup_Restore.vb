@@ -145,15 +145,6 @@ Module Backup_Restore
             End If
         Next
         conClose()
-
-
-
-        Try
-
-        Catch ex As Exception
-            MessageBox.Show("No Restore folder on " & dat & " in your " & Dest & " Folder")
-            Exit Sub
-        End Try
     End Sub
 
     Public Sub CompressFile(ByVal sourceFile As String, ByVal destinationFile As String)
