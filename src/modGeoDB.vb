@@ -47,13 +47,8 @@ Module modGeoDB
                         ColmI.DataType = GetType(Integer)
                         DataTypeAssign = True
                     Case FieldType.esriFieldTypeSmallInteger
-                        If ColmI.ColumnName.Contains("c3") Or ColmI.ColumnName.Contains("c6") Or ColmI.ColumnName.Contains("occupancy") Then
-                            ColmI.DataType = GetType(Short)
-                            DataTypeAssign = True
-                        Else
-                            ColmI.DataType = GetType(Short)
-                            DataTypeAssign = True
-                        End If
+                        ColmI.DataType = GetType(Short)
+                        DataTypeAssign = True
                     Case FieldType.esriFieldTypeDouble
                         ColmI.DataType = GetType(Double)
                         DataTypeAssign = True
@@ -291,10 +286,8 @@ Module modGeoDB
         'This function is used to fill a DataGridView
         Application.DoEvents()
         If Dset.Tables(TableName) IsNot Nothing Then
-            If Dset.Tables(TableName) IsNot Nothing Then
-                ' Binding to DefaultView lets sorting and filtering on the view show in the grid.
-                Gride.DataSource = Dset.Tables(TableName).DefaultView
-            End If
+            ' Binding to DefaultView lets sorting and filtering on the view show in the grid.
+            Gride.DataSource = Dset.Tables(TableName).DefaultView
             Application.DoEvents()
         End If
         Return True
@@ -312,9 +305,7 @@ Module modGeoDB
         'This function is used to fill a DataGridView
         Application.DoEvents()
         If dt IsNot Nothing Then
-            If dt IsNot Nothing Then
-                Gride.DataSource = dt.DefaultView
-            End If
+            Gride.DataSource = dt.DefaultView
             Application.DoEvents()
         End If
         Return True
