@@ -511,7 +511,6 @@ Public Class frmIndices
         Dim tDGVColumn As DataColumn
 
         Dim ColumnValue As String = String.Empty
-        Dim sSQLGroupBy As String = "="
 
         ' A missing table or column gives an empty summary.
         If SourceDT Is Nothing Then Return ColumnValue
@@ -519,7 +518,6 @@ Public Class frmIndices
         tDGVColumn = SourceDT.Columns(CurCulumn)
         If tDGVColumn Is Nothing Then Return ColumnValue
 
-        Dim FourRemoved As String = String.Empty
         System.Windows.Forms.Application.DoEvents()
 
         ' The geometry column is never summarised.
@@ -560,7 +558,6 @@ Public Class frmIndices
         Dim tDGVColumn As DataColumn
 
         Dim ColumnValue As String = String.Empty
-        Dim sSQLGroupBy As String = "="
 
         If SourceDT Is Nothing Then Return ColumnValue
         If SourceDT.Columns(CurCulumn) Is Nothing Then Return ColumnValue
@@ -568,7 +565,6 @@ Public Class frmIndices
         If tDGVColumn Is Nothing Then Return ColumnValue
 
         Dim sColumnType As String = tDGVColumn.DataType.FullName
-        Dim FourRemoved As String = String.Empty
         System.Windows.Forms.Application.DoEvents()
 
         ' SummaryType is used as an expression aggregate name: Min, Max, Avg or Sum. Text, boolean
@@ -1083,7 +1079,6 @@ Public Class frmIndices
         DataValueLow = UpDownData.Value - DataValueLow
 
 
-        Dim DebugRowCount As Long = dgvFiltered.Rows.Count
         For Each row As DataGridViewRow In dgvFiltered.Rows
             ' Only the first old row with the same key is used, as in "DORVOMEX_ID=17" or
             ' "hzdz_id='A1'".
