@@ -166,7 +166,7 @@ Module MsWords
                 WTable.Cell(ElementStartNumber + 1, 2).Range.Text = GetValueByCode(DBManageDset.Tables("EmergencyStock"), .Item("c5"), "NCode", "Display")
                 ' String.Replace is case-sensitive, so only a lowercase "haven" becomes "Shelter";
                 ' "Safe haven" reads "Safe Shelter".
-                WTable.Cell(ElementStartNumber + 1, 4).Range.Text = GetValueByCode(DBManageDset.Tables("SafeHaven_Master"), .Item("c9"), "NCode", "Display").ToString.Replace("haven", "Shelter")
+                WTable.Cell(ElementStartNumber + 1, 4).Range.Text = GetValueByCode(DBManageDset.Tables("SafeHaven_Master"), .Item("c9"), "NCode", "Display").Replace("haven", "Shelter")
 
 
                 'Critical Vital Facility

@@ -497,7 +497,7 @@ Public Class frmIndices
 
             Return dgvColumn
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -934,7 +934,7 @@ Public Class frmIndices
 
                 For Each row As DataGridViewRow In Me.dgvVC.SelectedRows
                     'updating percentage progress when export data into word
-                    MsWords.Export_Data_IntoWord(GeoDsetOrg, GeoDsetUpd, row.Cells("dorvomex_id").Value, SelectedFolder, (IIf(Chk = MsgBoxResult.Yes, True, False)), True)
+                    MsWords.Export_Data_IntoWord(GeoDsetOrg, GeoDsetUpd, row.Cells("dorvomex_id").Value, SelectedFolder, IIf(Chk = MsgBoxResult.Yes, True, False), True)
                     ' This is an increment, not a position. With 3 rows selected, the row at index
                     ' 0 adds 0.0001 because -21 is raised, and the row at index 2 adds 200 / 3 -
                     ' 21, about 45.7.
@@ -1132,7 +1132,7 @@ Public Class frmIndices
                                 Dim dgvComboCol As DataGridViewComboBoxColumn = dgvColumn
                                 ' For combo columns the tooltip shows the display text of the old
                                 ' code rather than the code itself.
-                                row.Cells(dgvColumn.Name).ToolTipText = MsWords.GetValueByCode(dgvComboCol.DataSource, ((drOld(dgvColumn.Name))), dgvComboCol.ValueMember, dgvComboCol.DisplayMember)
+                                row.Cells(dgvColumn.Name).ToolTipText = MsWords.GetValueByCode(dgvComboCol.DataSource, drOld(dgvColumn.Name), dgvComboCol.ValueMember, dgvComboCol.DisplayMember)
                             Else
                                 row.Cells(dgvColumn.Name).ToolTipText = drOld(dgvColumn.Name)
                             End If
