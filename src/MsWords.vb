@@ -44,8 +44,6 @@ Module MsWords
         Dim ElementStartNumber As Long
         Dim WTable As Word.Table
 
-        Dim PercentExposed As Single
-
         oWord.Visible = False
         ' DoEvents lets the form repaint during slow Word calls. Any pending UI event, including a
         ' click that starts another export, can run at each of these points.
@@ -65,7 +63,6 @@ Module MsWords
             oDoc = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
             Dim MyDoc As Word.Document = oDoc
 
-            PercentExposed = .Select("dorvomex_id=" & DORVOMEX_IDs)(0)("mhz_risk")
             Dim TotalTips As Integer = .Rows.Count
             ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
             ' Village_Priority_Rank is numbered on import. Three riskier villages give 4.
@@ -382,8 +379,6 @@ Module MsWords
             WTable.Cell(2, 3).Merge(WTable.Cell(WTable.Rows.Count - 1, 3))
             WTable.Cell(2, 5).Merge(WTable.Cell(WTable.Rows.Count - 1, 5))
 
-            Dim LivingZoneRisk As Single = UpdatedRow.Item("mhz_risk")
-
 
             'Table 4 Information Table Number 4
             ElementStartNumber = 3
@@ -454,8 +449,6 @@ Module MsWords
         Dim ElementStartNumber As Long
         Dim WTable As Word.Table
 
-        Dim PercentExposed As Single
-
         oWord.Visible = False
         Application.DoEvents()
         With OrgDset.Tables("settlement")
@@ -467,7 +460,6 @@ Module MsWords
             oDoc = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
             Dim MyDoc As Word.Document = oDoc
 
-            PercentExposed = .Select("dorvomex_id=" & DORVOMEX_IDs)(0)("mhz_risk")
             Dim TotalTips As Integer = .Rows.Count
             ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
             ' Village_Priority_Rank is numbered on import. Three riskier villages give 4.
@@ -733,8 +725,6 @@ Module MsWords
             Next
             WTable.Cell(2, 3).Merge(WTable.Cell(WTable.Rows.Count - 1, 3))
             WTable.Cell(2, 5).Merge(WTable.Cell(WTable.Rows.Count - 1, 5))
-
-            Dim LivingZoneRisk As Single = UpdatedRow.Item("mhz_risk")
 
 
             'Table 4 Information Table Number 4
