@@ -40,7 +40,6 @@ Module MsWords
         ' goes on. The function returns True whatever happened.
         On Error Resume Next
         Dim oWord As Microsoft.Office.Interop.Word.Application = CreateObject("Word.Application")
-        Dim oDoc As Word.Document
         Dim ElementStartNumber As Long
         Dim WTable As Word.Table
 
@@ -60,8 +59,7 @@ Module MsWords
             Application.DoEvents()
             ' The fifth argument of Documents.Open is the password needed to open the protected
             ' template.
-            oDoc = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
-            Dim MyDoc As Word.Document = oDoc
+            Dim MyDoc As Word.Document = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
 
             Dim TotalTips As Integer = .Rows.Count
             ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
@@ -445,7 +443,6 @@ Module MsWords
         ' whatever happened.
         On Error Resume Next
         Dim oWord As Microsoft.Office.Interop.Word.Application = CreateObject("Word.Application")
-        Dim oDoc As Word.Document
         Dim ElementStartNumber As Long
         Dim WTable As Word.Table
 
@@ -457,8 +454,7 @@ Module MsWords
             Dim SavePath As String = FolderPath & "\" & DORVOMEX_IDs & "_" & SaveFileName.Replace("/", " ").Replace("\", " ") & "_" & ConvertDateToLong(Date.Now) & "-" & ConvertTimeToLong(Date.Now) & ".docx"
             File.Copy(Application.StartupPath & "\CALTETRO.docx", SavePath)
             Application.DoEvents()
-            oDoc = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
-            Dim MyDoc As Word.Document = oDoc
+            Dim MyDoc As Word.Document = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
 
             Dim TotalTips As Integer = .Rows.Count
             ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
