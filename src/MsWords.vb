@@ -61,7 +61,7 @@ Module MsWords
             ' template.
             Dim MyDoc As Word.Document = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
 
-            Dim TotalTips As Integer = .Rows.Count
+            Dim TotalVillages As Integer = .Rows.Count
             ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
             ' Village_Priority_Rank is numbered on import. Three riskier villages give 4.
             Dim VillageRankFromTop As Integer = Array.IndexOf(.Select("dorvomex_id is not null", "mhz_risk desc"), .Select("dorvomex_id=" & DORVOMEX_IDs)(0)) + 1
@@ -69,8 +69,8 @@ Module MsWords
             Dim UpdatedRow As DataRow = UpdDset.Tables("settlement").Select("dorvomex_id=" & DORVOMEX_IDs)(0)
             Dim VPop As Long = 0
             Dim VHolds As Long = 0
-            Dim HVinPT1 As String = String.Empty
-            Dim HVinPT2 As String = String.Empty
+            Dim VulnerabilityScale As String = String.Empty
+            Dim RiskScale As String = String.Empty
             Dim LZTotal As Int16 = OrgDset.Tables("Living_Zone").Compute("Count(p1)", "dorvomex_id=" & DORVOMEX_IDs)
             ' Bookmark text goes through Word's shared Selection. Table cells below are written
             ' through WTable directly and do not depend on where the selection is.
@@ -80,11 +80,11 @@ Module MsWords
             ' Format rounds to two decimals, and the resulting string is compared as a number. Up
             ' to 0.3 is Low, above 0.6 is High, anything between is Medium. For example, 0.304
             ' shows as 0.3 and is Low, and 0.61 is High.
-            HVinPT1 = IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") > 0.6, "High", "Medium"))
-            HVinPT2 = IIf(Format(VillageAdmin("mhz_Risk"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Risk"), "0.##") > 0.6, "High", "Medium"))
+            VulnerabilityScale = IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") > 0.6, "High", "Medium"))
+            RiskScale = IIf(Format(VillageAdmin("mhz_Risk"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Risk"), "0.##") > 0.6, "High", "Medium"))
             Dim BGdesc As String = String.Format("The village comprised of {0} population and {1} households. The population resides in {2} living zone(s). ", VPop, VHolds, LZTotal)
             BGdesc += String.Format("The village is exposed by {0} hazards with cumulative exposure of {1}. ", VillageAdmin("TotHazard"), Format(VillageAdmin("mhz_exposure"), "0.##"))
-            BGdesc += String.Format("The vulnerability and multi hazards risk index are {0} ({1}) and {2} ({3}) respectively. ", Format(VillageAdmin("mhz_Vulnerability"), "0.##"), HVinPT1, Format(VillageAdmin("mhz_Risk"), "0.##"), HVinPT2)
+            BGdesc += String.Format("The vulnerability and multi hazards risk index are {0} ({1}) and {2} ({3}) respectively. ", Format(VillageAdmin("mhz_Vulnerability"), "0.##"), VulnerabilityScale, Format(VillageAdmin("mhz_Risk"), "0.##"), RiskScale)
             ' A null or non-date udate leaves this sentence out. Only the month name and year are
             ' shown.
             If IsDate(VillageAdmin("udate")) Then
@@ -456,7 +456,7 @@ Module MsWords
             Application.DoEvents()
             Dim MyDoc As Word.Document = oWord.Documents.Open(SavePath, , , , "DOCUMENT_PASSWORD")
 
-            Dim TotalTips As Integer = .Rows.Count
+            Dim TotalVillages As Integer = .Rows.Count
             ' The village's place, from 1, with the settlements sorted by mhz_risk highest first, as
             ' Village_Priority_Rank is numbered on import. Three riskier villages give 4.
             Dim VillageRankFromTop As Integer = Array.IndexOf(.Select("dorvomex_id is not null", "mhz_risk desc"), .Select("dorvomex_id=" & DORVOMEX_IDs)(0)) + 1
@@ -464,21 +464,21 @@ Module MsWords
             Dim UpdatedRow As DataRow = UpdDset.Tables("settlement").Select("dorvomex_id=" & DORVOMEX_IDs)(0)
             Dim VPop As Long = 0
             Dim VHolds As Long = 0
-            Dim HVinPT1 As String = String.Empty
-            Dim HVinPT2 As String = String.Empty
+            Dim VulnerabilityScale As String = String.Empty
+            Dim RiskScale As String = String.Empty
             Dim LZTotal As Int16 = OrgDset.Tables("Living_Zone").Compute("Count(p1)", "dorvomex_id=" & DORVOMEX_IDs)
             FillBookMarkInMsWordFile(oWord, "Header", SaveFileName & " (" & DORVOMEX_IDs & ")", True, False)
             VHolds = VillageAdmin("Total_Household")
             VPop = VillageAdmin("Total_Population")
             ' Rounded to two decimals, then compared: up to 0.3 is Low, above 0.6 is High,
             ' otherwise Medium.
-            HVinPT1 = IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") > 0.6, "High", "Medium"))
-            HVinPT2 = IIf(Format(VillageAdmin("mhz_Risk"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Risk"), "0.##") > 0.6, "High", "Medium"))
+            VulnerabilityScale = IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Vulnerability"), "0.##") > 0.6, "High", "Medium"))
+            RiskScale = IIf(Format(VillageAdmin("mhz_Risk"), "0.##") <= 0.3, "Low", IIf(Format(VillageAdmin("mhz_Risk"), "0.##") > 0.6, "High", "Medium"))
             Dim BGdesc As String = String.Format("The village comprised of {0} population and {1} households. The population resides in {2} living zone(s). ", VPop, VHolds, LZTotal)
             BGdesc += String.Format("The village is exposed by {0} hazards with cumulative exposure of {1}. ", VillageAdmin("TotHazard"), Format(VillageAdmin("mhz_exposure"), "0.##"))
-            BGdesc += String.Format("The vulnerability and multi hazards risk index are {0} ({1}) and {2} ({3}) respectively. ", Format(VillageAdmin("mhz_Vulnerability"), "0.##"), HVinPT1, Format(VillageAdmin("mhz_Risk"), "0.##"), HVinPT2)
-            ' TotalTips is the number of rows in the settlement table, whatever their ids.
-            BGdesc += String.Format("Based on risk index, the village is come at number {0} priority ranking out of the {1} assessed villages. ", VillageRankFromTop, TotalTips)
+            BGdesc += String.Format("The vulnerability and multi hazards risk index are {0} ({1}) and {2} ({3}) respectively. ", Format(VillageAdmin("mhz_Vulnerability"), "0.##"), VulnerabilityScale, Format(VillageAdmin("mhz_Risk"), "0.##"), RiskScale)
+            ' TotalVillages is the number of rows in the settlement table, whatever their ids.
+            BGdesc += String.Format("Based on risk index, the village is come at number {0} priority ranking out of the {1} assessed villages. ", VillageRankFromTop, TotalVillages)
             If IsDate(VillageAdmin("udate")) Then
                 Dim tempDate As Date = CDate(VillageAdmin("udate"))
                 BGdesc += String.Format("The CALTETRO was conducted on {0}.", tempDate.ToString("MMMM, yyyy"))
@@ -826,11 +826,11 @@ Module MsWords
     ''' and underline. A missing bookmark raises an error here, which the callers' On Error Resume
     ''' Next turns into skipping this whole fill.
     ''' </summary>
-    Public Function FillBookMarkInMsWordFile(ByVal WordFile As Microsoft.Office.Interop.Word.Application, ByVal BookMarkName As String, ByVal Values As String, Optional ByVal ValuesBold As Boolean = False, Optional ByVal ValuesUnderline As Boolean = False) As Boolean
-        WordFile.Application.Selection.GoTo(Word.WdGoToItem.wdGoToBookmark, , , BookMarkName)
-        WordFile.Application.Selection.Font.Bold = ValuesBold
-        WordFile.Application.Selection.Font.Underline = ValuesUnderline
-        WordFile.Application.Selection.TypeText(Values)
+    Public Function FillBookMarkInMsWordFile(ByVal WordApp As Microsoft.Office.Interop.Word.Application, ByVal BookMarkName As String, ByVal Values As String, Optional ByVal ValuesBold As Boolean = False, Optional ByVal ValuesUnderline As Boolean = False) As Boolean
+        WordApp.Application.Selection.GoTo(Word.WdGoToItem.wdGoToBookmark, , , BookMarkName)
+        WordApp.Application.Selection.Font.Bold = ValuesBold
+        WordApp.Application.Selection.Font.Underline = ValuesUnderline
+        WordApp.Application.Selection.TypeText(Values)
 
         Return True
     End Function
