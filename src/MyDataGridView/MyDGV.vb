@@ -161,9 +161,9 @@ Friend Class MyDGV
                     If DragDropType = 0 Then
                         ' The column move uses DragDropSourceIndex rather than this payload. The
                         ' row move reads its payload back in OnDragDrop.
-                        Dim abc As DragDropEffects = Me.DoDragDrop(Me.Columns(DragDropSourceIndex), DragDropEffects.Move)
+                        Me.DoDragDrop(Me.Columns(DragDropSourceIndex), DragDropEffects.Move)
                     ElseIf DragDropType = 1 Then
-                        Dim abc As DragDropEffects = Me.DoDragDrop(Me.Rows(DragDropSourceIndex), DragDropEffects.Move)
+                        Me.DoDragDrop(Me.Rows(DragDropSourceIndex), DragDropEffects.Move)
                     End If
                     ' The drag is over, dropped or cancelled, so the drop marker goes.
                     DragDropCurrentIndex = -1
