@@ -497,7 +497,7 @@ Public Class frmIndices
 
             Return dgvColumn
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -511,7 +511,6 @@ Public Class frmIndices
         Dim tDGVColumn As DataColumn
 
         Dim ColumnValue As String = String.Empty
-        Dim sSQLGroupBy As String = "="
 
         ' A missing table or column gives an empty summary.
         If SourceDT Is Nothing Then Return ColumnValue
@@ -519,7 +518,6 @@ Public Class frmIndices
         tDGVColumn = SourceDT.Columns(CurCulumn)
         If tDGVColumn Is Nothing Then Return ColumnValue
 
-        Dim FourRemoved As String = String.Empty
         System.Windows.Forms.Application.DoEvents()
 
         ' The geometry column is never summarised.
@@ -560,7 +558,6 @@ Public Class frmIndices
         Dim tDGVColumn As DataColumn
 
         Dim ColumnValue As String = String.Empty
-        Dim sSQLGroupBy As String = "="
 
         If SourceDT Is Nothing Then Return ColumnValue
         If SourceDT.Columns(CurCulumn) Is Nothing Then Return ColumnValue
@@ -568,7 +565,6 @@ Public Class frmIndices
         If tDGVColumn Is Nothing Then Return ColumnValue
 
         Dim sColumnType As String = tDGVColumn.DataType.FullName
-        Dim FourRemoved As String = String.Empty
         System.Windows.Forms.Application.DoEvents()
 
         ' SummaryType is used as an expression aggregate name: Min, Max, Avg or Sum. Text, boolean
@@ -938,7 +934,7 @@ Public Class frmIndices
 
                 For Each row As DataGridViewRow In Me.dgvVC.SelectedRows
                     'updating percentage progress when export data into word
-                    MsWords.Export_Data_IntoWord(GeoDsetOrg, GeoDsetUpd, row.Cells("dorvomex_id").Value, SelectedFolder, (IIf(Chk = MsgBoxResult.Yes, True, False)), True)
+                    MsWords.Export_Data_IntoWord(GeoDsetOrg, GeoDsetUpd, row.Cells("dorvomex_id").Value, SelectedFolder, IIf(Chk = MsgBoxResult.Yes, True, False), True)
                     ' This is an increment, not a position. With 3 rows selected, the row at index
                     ' 0 adds 0.0001 because -21 is raised, and the row at index 2 adds 200 / 3 -
                     ' 21, about 45.7.
@@ -1083,7 +1079,6 @@ Public Class frmIndices
         DataValueLow = UpDownData.Value - DataValueLow
 
 
-        Dim DebugRowCount As Long = dgvFiltered.Rows.Count
         For Each row As DataGridViewRow In dgvFiltered.Rows
             ' Only the first old row with the same key is used, as in "DORVOMEX_ID=17" or
             ' "hzdz_id='A1'".
@@ -1137,7 +1132,7 @@ Public Class frmIndices
                                 Dim dgvComboCol As DataGridViewComboBoxColumn = dgvColumn
                                 ' For combo columns the tooltip shows the display text of the old
                                 ' code rather than the code itself.
-                                row.Cells(dgvColumn.Name).ToolTipText = MsWords.GetValueByCode(dgvComboCol.DataSource, ((drOld(dgvColumn.Name))), dgvComboCol.ValueMember, dgvComboCol.DisplayMember)
+                                row.Cells(dgvColumn.Name).ToolTipText = MsWords.GetValueByCode(dgvComboCol.DataSource, drOld(dgvColumn.Name), dgvComboCol.ValueMember, dgvComboCol.DisplayMember)
                             Else
                                 row.Cells(dgvColumn.Name).ToolTipText = drOld(dgvColumn.Name)
                             End If
