@@ -179,7 +179,7 @@ Public Class frmDataValidation
         bsDGVError.Filter = "[Table/Layer_Name]='" & dgvDataValidation.Tag & "'"
         FillGrid_UsingBindingSource(bsDGVError, dgvErrors, "ID", System.ComponentModel.ListSortDirection.Ascending)
         ' The filter OBJECTID=0 is active while the grid builds and styles its columns. It is
-        ' cleared at 442 before ValidateData, because that method walks the grid's rows and only
+        ' cleared below before ValidateData, because that method walks the grid's rows and only
         ' rows shown in the view are checked.
         Dim dv As DataView = New DataView(DsetValidation.Tables(dgvDataValidation.Tag))
         dv.RowFilter = SqlCriteria
@@ -424,7 +424,7 @@ Public Class frmDataValidation
                                 ' A count above 1 means the value sits in two or more rows, and
                                 ' each of those rows gets its own entry: two rows with ID 12 give
                                 ' two errors. Numeric unique columns go into the filter unquoted;
-                                ' string columns are quoted at 641.
+                                ' string columns are quoted below.
                                 If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqeColumns & "=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value, "").Length > 1 Then
                                     CheckForDuplicate = True
                                 End If
@@ -595,7 +595,7 @@ Public Class frmDataValidation
                         End If
 
                         ' Null house counts are set to 0 through the grid, which also writes 0
-                        ' into the bound table, so the sum at 786 adds numbers rather than DBNull.
+                        ' into the bound table, so the sum below adds numbers rather than DBNull.
                         If row.Cells("h1a").Value Is DBNull.Value Then
                             row.Cells("h1a").Value = 0
                         End If
@@ -629,7 +629,7 @@ Public Class frmDataValidation
 
                     If dgvDataValidation.Tag = "settlement" And CurColumnsName = "caltetro_status" AndAlso Not IsDBNull(row.Cells("caltetro_status").Value) AndAlso Not IsDBNull(row.Cells("dorvomex_id").Value) Then
                         ' Completed needs at least one activity zone row with this dorvomex_id,
-                        ' and Pending at 803 needs none. Other statuses are not checked.
+                        ' and Pending, checked next, needs none. Other statuses are not checked.
                         If row.Cells("caltetro_status").Value = "Completed" And DsetValidation.Tables("activity_zone").Select("dorvomex_id=" & row.Cells("dorvomex_id").Value).Length = 0 Then
                             ErrorMessage = "The CALTETRO has been completed but settlement does not have any corresponding data into activity zone layer"
                             CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
@@ -671,7 +671,7 @@ Public Class frmDataValidation
             Next
             CurDGV.RowHeadersWidthSizeMode = Windows.Forms.DataGridViewRowHeadersWidthSizeMode.EnableResizing
             CurDGV.RowHeadersVisible = False
-            ' Users cannot edit cells, but the code still writes to them at 690 and 770.
+            ' Users cannot edit cells, but the code still writes to them in ValidateData.
             CurDGV.EditMode = DataGridViewEditMode.EditProgrammatically
             CurDGV.AutoSizeColumnsMode = Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
             CurDGV.ScrollBars = Windows.Forms.ScrollBars.Both
