@@ -132,7 +132,7 @@ Public Class frmDataValidation
                 ToolTipsCell.ToolTipText = Issue
             End If
         End If
-        ' AddError always returns False. Callers assign the result to CheckForDuplicate so the
+        ' AddError always returns False. Callers assign the result to HasIssue so the
         ' flag clears once the issue is logged, and the next check on the same cell starts from no
         ' issue.
         Return False
@@ -349,7 +349,7 @@ Public Class frmDataValidation
         ' With On Error Resume Next, a lookup or conversion that throws for one cell does not end
         ' validation; execution carries on at the following statement.
         On Error Resume Next
-        Dim CheckForDuplicate As Boolean
+        Dim HasIssue As Boolean
         Dim ErrorMessage As String = String.Empty
         Dim DuplicateEnteries As DataTable
 
@@ -383,7 +383,7 @@ Public Class frmDataValidation
                 Dim drInforType As DataRow = DBManageDset.Tables("DB_Management").Select("OrgTables like '%" & dgvDataValidation.Tag & "%' and  Field_Name='" & col.Name & "'", "Tables, DisplayOrder")(0)
                 For Each row As DataGridViewRow In dgvDataValidation.Rows
                     Application.DoEvents()
-                    CheckForDuplicate = False
+                    HasIssue = False
                     ErrorMessage = String.Empty
                     Dim GetValue As String = String.Empty
                     ' The null, duplicate, range and value-list checks run only for columns
@@ -393,11 +393,11 @@ Public Class frmDataValidation
 
                         'CHECKING FOR NULL / EMPTY
                         If dgvDataValidation.Item(col.Index, row.Index).Value Is DBNull.Value Then
-                            ' CheckForDuplicate marks that the current cell has an issue of any
-                            ' kind, not only a duplicate. The range, allowed-value and
-                            ' disallowed-value checks below run only while it is False, so this
-                            ' group logs at most the first failing check per cell.
-                            CheckForDuplicate = True
+                            ' HasIssue marks that the current cell has an issue of any kind. The
+                            ' range, allowed-value and disallowed-value checks below run only
+                            ' while it is False, so this group logs at most the first failing
+                            ' check per cell.
+                            HasIssue = True
                             ErrorMessage = "Contained null value"
                             GetValue = "NULL"
                         Else
@@ -405,7 +405,7 @@ Public Class frmDataValidation
                                 ' For strings, only "" and a single space count as empty; other
                                 ' whitespace passes.
                                 If dgvDataValidation.Item(col.Index, row.Index).Value = " " Or dgvDataValidation.Item(col.Index, row.Index).Value = "" Then
-                                    CheckForDuplicate = True
+                                    HasIssue = True
                                     ErrorMessage = "Contained null value"
                                     GetValue = "NULL"
                                 End If
@@ -418,7 +418,7 @@ Public Class frmDataValidation
                         End If
 
                         'CHECK FOR DUPLICATE VALUES FOR UNIQUE COLUMNS
-                        If CheckForDuplicate = False And col.Name.ToUpper = UniqeColumns.ToUpper Then
+                        If HasIssue = False And col.Name.ToUpper = UniqeColumns.ToUpper Then
                             Dim ColumnsName As Object = DsetValidation.Tables(dgvDataValidation.Tag).Columns(UniqeColumns)
                             If ColumnsName.DataType.Name <> "String" Then
                                 ' A count above 1 means the value sits in two or more rows, and
@@ -426,22 +426,22 @@ Public Class frmDataValidation
                                 ' two errors. Numeric unique columns go into the filter unquoted;
                                 ' string columns are quoted below.
                                 If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqeColumns & "=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value, "").Length > 1 Then
-                                    CheckForDuplicate = True
+                                    HasIssue = True
                                 End If
                             Else
                                 If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqeColumns & "='" & dgvDataValidation.Item(UniqeColumns, row.Index).Value & "'", "").Length > 1 Then
-                                    CheckForDuplicate = True
+                                    HasIssue = True
                                 End If
                             End If
 
-                            If CheckForDuplicate = True Then
+                            If HasIssue = True Then
                                 ErrorMessage = "Unique column " & UniqeColumns & " contain duplicate values"
-                                CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                                HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                             End If
                         End If
 
                         ' A range applies only when both bounds are set in the metadata.
-                        If CheckForDuplicate = False AndAlso Not drInforType("ValidMinValue") Is DBNull.Value AndAlso Not drInforType("ValidMaxValue") Is DBNull.Value Then
+                        If HasIssue = False AndAlso Not drInforType("ValidMinValue") Is DBNull.Value AndAlso Not drInforType("ValidMaxValue") Is DBNull.Value Then
                             Dim GetDecValue As Object
                             ' Values containing "/" are compared as dates. All others go through
                             ' CInt, which rounds to a whole number before the comparison, so 2.6
@@ -455,27 +455,27 @@ Public Class frmDataValidation
 
 
                             If GetDecValue < drInforType("ValidMinValue") Or GetDecValue > drInforType("ValidMaxValue") Then
-                                CheckForDuplicate = True
+                                HasIssue = True
                                 ErrorMessage = "Value is not within range"
                             End If
                         End If
 
-                        If CheckForDuplicate = False AndAlso Not drInforType("ValidValue") Is DBNull.Value Then
+                        If HasIssue = False AndAlso Not drInforType("ValidValue") Is DBNull.Value Then
                             ' ValidValue is searched as one string, not split into a list. With
                             ' ValidValue "Low,Medium,High", any cell text found inside that string
                             ' passes.
                             If Not drInforType("ValidValue").ToString.Contains(dgvDataValidation.Item(col.Index, row.Index).Value) Then
-                                CheckForDuplicate = True
+                                HasIssue = True
                                 ErrorMessage = "Contained invalid value"
                                 GetValue = dgvDataValidation.Item(col.Index, row.Index).Value
                             End If
                         End If
 
-                        If CheckForDuplicate = False AndAlso Not drInforType("InvalidValue") Is DBNull.Value Then
+                        If HasIssue = False AndAlso Not drInforType("InvalidValue") Is DBNull.Value Then
                             ' The same substring test, inverted: the cell fails if its text occurs
                             ' anywhere in InvalidValue.
                             If drInforType("InvalidValue").ToString.Contains(dgvDataValidation.Item(col.Index, row.Index).Value) Then
-                                CheckForDuplicate = True
+                                HasIssue = True
                                 ErrorMessage = "Contained invalid value"
                                 GetValue = dgvDataValidation.Item(col.Index, row.Index).Value
                             End If
@@ -483,7 +483,7 @@ Public Class frmDataValidation
 
                     End If
 
-                    If CheckForDuplicate = True Then
+                    If HasIssue = True Then
                         If drInforType("IssuesType") Is DBNull.Value Then
                             ' The default is written into the metadata row itself, so later rows
                             ' of this column also report as Error without passing through this
@@ -496,7 +496,7 @@ Public Class frmDataValidation
                             ' logged.
                             dgvDataValidation.Item(UniqeColumns, row.Index).Value = ""
                         End If
-                        CheckForDuplicate = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, IIf(dgvDataValidation.Item(UniqeColumns, row.Index).Value Is DBNull.Value, "", dgvDataValidation.Item(UniqeColumns, row.Index).Value), col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                        HasIssue = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, IIf(dgvDataValidation.Item(UniqeColumns, row.Index).Value Is DBNull.Value, "", dgvDataValidation.Item(UniqeColumns, row.Index).Value), col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                     End If
 
                     'DO NOT DELETE THIS PORTION 
@@ -517,11 +517,11 @@ Public Class frmDataValidation
                                     ' then must the field hold 0 or 100.
                                     If Not GeoDsetOrg.Tables("az_area_Exp").Select("DORVOMEX_ID=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value & " AND " & CurColumnsName.Replace("c3", "") & "_Exposure Is Not Null", "").Length < 1 Then
                                         If dgvDataValidation.Item(col.Index, row.Index).Value Is DBNull.Value Then
-                                            CheckForDuplicate = True
+                                            HasIssue = True
                                             ErrorMessage = "Village is exposed by " & GetHazardName(CurColumnsName.Replace("c3", "")) & " hazard but in the EWS field, it contained null value."
                                         Else
                                             If dgvDataValidation.Item(col.Index, row.Index).Value <> 0 And dgvDataValidation.Item(col.Index, row.Index).Value <> 100 Then
-                                                CheckForDuplicate = True
+                                                HasIssue = True
                                                 ErrorMessage = "Village is exposed by " & GetHazardName(CurColumnsName.Replace("c3", "")) & " hazard but in the EWS field, value does not contain either Yes or No"
                                             End If
                                         End If
@@ -530,21 +530,21 @@ Public Class frmDataValidation
                                 If CurColumnsName.Contains("c6") Then
                                     If Not GeoDsetOrg.Tables("az_area_Exp").Select("DORVOMEX_ID=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value & " AND " & CurColumnsName.Replace("c6", "") & "_Exposure Is Not Null", "").Length < 1 Then
                                         If dgvDataValidation.Item(col.Index, row.Index).Value Is DBNull.Value Then
-                                            CheckForDuplicate = True
+                                            HasIssue = True
                                             ErrorMessage = "Village is exposed by " & GetHazardName(CurColumnsName.Replace("c6", "")) & " hazard but safe haven field contained null value."
                                         Else
                                             ' When the village is exposed, safe haven fields
                                             ' accept only 0, 50 or 100.
                                             If dgvDataValidation.Item(col.Index, row.Index).Value <> 0 And dgvDataValidation.Item(col.Index, row.Index).Value <> 50 And dgvDataValidation.Item(col.Index, row.Index).Value <> 100 Then
-                                                CheckForDuplicate = True
+                                                HasIssue = True
                                                 ErrorMessage = "Village is exposed by " & GetHazardName(CurColumnsName.Replace("c6", "")) & " hazard but in the safe haven field, value does not contain Identified or Identified and assessed or No Safe haven"
                                             End If
                                         End If
                                     End If
                                 End If
                             End If
-                            If CheckForDuplicate = True Then
-                                CheckForDuplicate = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            If HasIssue = True Then
+                                HasIssue = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                             End If
                         End If
                     End If
@@ -556,13 +556,13 @@ Public Class frmDataValidation
                         ' value is placed unquoted, so the two fields are compared as numbers. A
                         ' null value is left to the null check.
                         If DsetValidation.Tables(RelationshipTable).Select(RelationshipDestinationField & "=" & row.Cells(RelationshipSourceField).Value).Length = 0 Then
-                            CheckForDuplicate = True
+                            HasIssue = True
                             ErrorMessage = "The " & RelationshipSourceField & " field's value of " & row.Cells(RelationshipSourceField).Value & " does not have any corresponding data in the " & RelationshipTable & " layer/table"
                         End If
                     End If
 
-                    If CheckForDuplicate = True Then
-                        CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                    If HasIssue = True Then
+                        HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                     End If
 
                     'When hq is updated, it means the disaster done and relief provided ... ex. HQ 1 
@@ -572,18 +572,18 @@ Public Class frmDataValidation
                         ' Warning rather than an Error.
                         If Not IsDBNull(row.Cells("dorvomex_id").Value) AndAlso DsetValidation.Tables("settlement").Select("dorvomex_dist_id=" & row.Cells("dorvomex_id").Value).Length > 0 Then
                             If row.Cells(CurColumnsName).Value Is DBNull.Value Then
-                                CheckForDuplicate = True
+                                HasIssue = True
                                 ErrorMessage = "The " & row.Cells("adm2_n_en").Value & " district is the targeted district and " & CurColumnsName & " field contain null value."
                             End If
                         End If
 
-                        If CheckForDuplicate = True Then
-                            CheckForDuplicate = AddError("Warning", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                        If HasIssue = True Then
+                            HasIssue = AddError("Warning", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
                     'Checking when LZ_Info table is updated / live zone info 
-                    CheckForDuplicate = False
+                    HasIssue = False
                     ' The living zone totals are checked once per row, when the loop reaches
                     ' column p1, and each mismatch is logged on its own.
                     If dgvDataValidation.Tag = "vuln_param_lz" And CurColumnsName = "p1" Then
@@ -591,7 +591,7 @@ Public Class frmDataValidation
                         ' p2b 55 is logged.
                         If Not (IsDBNull(row.Cells("p1").Value) Or IsDBNull(row.Cells("p2a").Value) Or IsDBNull(row.Cells("p2b").Value)) AndAlso row.Cells("p1").Value <> (row.Cells("p2a").Value + row.Cells("p2b").Value) Then
                             ErrorMessage = "The total number of people in the living zone does not match the number of males + females."
-                            CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
 
                         ' Null house counts are set to 0 through the grid, which also writes 0
@@ -615,7 +615,7 @@ Public Class frmDataValidation
                         ' A zone whose five house counts are all 0 or null is logged.
                         If (row.Cells("h1a").Value + row.Cells("h1b").Value + row.Cells("h1c").Value + row.Cells("h1d").Value + row.Cells("h1e").Value) = 0 Then
                             ErrorMessage = "The total number of houses in the living zone is 0."
-                            CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
 
 
@@ -623,7 +623,7 @@ Public Class frmDataValidation
                         ' 20 match p1 120.
                         If Not (IsDBNull(row.Cells("p1").Value) Or IsDBNull(row.Cells("p2c").Value) Or IsDBNull(row.Cells("p2d").Value) Or IsDBNull(row.Cells("p2e").Value)) AndAlso row.Cells("p1").Value <> (row.Cells("p2c").Value + row.Cells("p2d").Value + row.Cells("p2e").Value) Then
                             ErrorMessage = "The total number of people in the living zone does not match the number of Childrens (<12 yrs) + Adults (12 to 60 yrs) + Senior Citizen (>60 yrs)."
-                            CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
@@ -632,11 +632,11 @@ Public Class frmDataValidation
                         ' and Pending, checked next, needs none. Other statuses are not checked.
                         If row.Cells("caltetro_status").Value = "Completed" And DsetValidation.Tables("activity_zone").Select("dorvomex_id=" & row.Cells("dorvomex_id").Value).Length = 0 Then
                             ErrorMessage = "The CALTETRO has been completed but settlement does not have any corresponding data into activity zone layer"
-                            CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                         If row.Cells("caltetro_status").Value = "Pending" And DsetValidation.Tables("activity_zone").Select("dorvomex_id=" & row.Cells("dorvomex_id").Value).Length > 0 Then
                             ErrorMessage = "The CALTETRO status shows as pending but settlement has the corresponding data into activity zone layer"
-                            CheckForDuplicate = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
