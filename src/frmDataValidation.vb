@@ -345,7 +345,7 @@ Public Class frmDataValidation
         Return dtGroup
     End Function
 
-    Private Function ValidateData(ByVal UniqeColumns As String) As Boolean
+    Private Function ValidateData(ByVal UniqueField As String) As Boolean
         ' With On Error Resume Next, a lookup or conversion that throws for one cell does not end
         ' validation; execution carries on at the following statement.
         On Error Resume Next
@@ -366,7 +366,7 @@ Public Class frmDataValidation
             End If
         Next CurColRow
 
-        DuplicateEnteries = GroupBy(UniqeColumns, UniqeColumns, DsetValidation.Tables(dgvDataValidation.Tag))
+        DuplicateEnteries = GroupBy(UniqueField, UniqueField, DsetValidation.Tables(dgvDataValidation.Tag))
 
         ' Hidden columns, including the geometry and old_id columns that SetSettingDGV hides, are
         ' never validated.
@@ -418,25 +418,25 @@ Public Class frmDataValidation
                         End If
 
                         'CHECK FOR DUPLICATE VALUES FOR UNIQUE COLUMNS
-                        If HasIssue = False And col.Name.ToUpper = UniqeColumns.ToUpper Then
-                            Dim ColumnsName As Object = DsetValidation.Tables(dgvDataValidation.Tag).Columns(UniqeColumns)
-                            If ColumnsName.DataType.Name <> "String" Then
+                        If HasIssue = False And col.Name.ToUpper = UniqueField.ToUpper Then
+                            Dim UniqueColumn As DataColumn = DsetValidation.Tables(dgvDataValidation.Tag).Columns(UniqueField)
+                            If UniqueColumn.DataType.Name <> "String" Then
                                 ' A count above 1 means the value sits in two or more rows, and
                                 ' each of those rows gets its own entry: two rows with ID 12 give
                                 ' two errors. Numeric unique columns go into the filter unquoted;
                                 ' string columns are quoted below.
-                                If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqeColumns & "=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value, "").Length > 1 Then
+                                If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqueField & "=" & dgvDataValidation.Item(UniqueField, row.Index).Value, "").Length > 1 Then
                                     HasIssue = True
                                 End If
                             Else
-                                If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqeColumns & "='" & dgvDataValidation.Item(UniqeColumns, row.Index).Value & "'", "").Length > 1 Then
+                                If DsetValidation.Tables(dgvDataValidation.Tag).Select(UniqueField & "='" & dgvDataValidation.Item(UniqueField, row.Index).Value & "'", "").Length > 1 Then
                                     HasIssue = True
                                 End If
                             End If
 
                             If HasIssue = True Then
-                                ErrorMessage = "Unique column " & UniqeColumns & " contain duplicate values"
-                                HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                                ErrorMessage = "Unique column " & UniqueField & " contain duplicate values"
+                                HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                             End If
                         End If
 
@@ -490,13 +490,13 @@ Public Class frmDataValidation
                             ' line again.
                             drInforType("IssuesType") = "Error"
                         End If
-                        If dgvDataValidation.Item(UniqeColumns, row.Index).Value Is DBNull.Value Then
+                        If dgvDataValidation.Item(UniqueField, row.Index).Value Is DBNull.Value Then
                             ' This writes through the grid into the bound table, so a null unique
                             ' value becomes an empty string in DsetValidation before the error is
                             ' logged.
-                            dgvDataValidation.Item(UniqeColumns, row.Index).Value = ""
+                            dgvDataValidation.Item(UniqueField, row.Index).Value = ""
                         End If
-                        HasIssue = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, IIf(dgvDataValidation.Item(UniqeColumns, row.Index).Value Is DBNull.Value, "", dgvDataValidation.Item(UniqeColumns, row.Index).Value), col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                        HasIssue = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, IIf(dgvDataValidation.Item(UniqueField, row.Index).Value Is DBNull.Value, "", dgvDataValidation.Item(UniqueField, row.Index).Value), col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                     End If
 
                     'DO NOT DELETE THIS PORTION 
@@ -509,13 +509,13 @@ Public Class frmDataValidation
                             ' removed, plus "_Exposure". For example, a column "xc3" is checked
                             ' against "x_Exposure". Without that column in az_area_Exp, or for a
                             ' row with a null key, no exposure rule applies.
-                            If Not GeoDsetOrg.Tables("az_area_Exp").Columns(CurColumnsName.Replace("c3", "").Replace("c6", "") & "_Exposure") Is Nothing AndAlso Not IsDBNull(dgvDataValidation.Item(UniqeColumns, row.Index).Value) Then
+                            If Not GeoDsetOrg.Tables("az_area_Exp").Columns(CurColumnsName.Replace("c3", "").Replace("c6", "") & "_Exposure") Is Nothing AndAlso Not IsDBNull(dgvDataValidation.Item(UniqueField, row.Index).Value) Then
 
                                 If CurColumnsName.Contains("c3") Then
                                     ' "Not ... < 1" means at least one az_area_Exp row for this
                                     ' DORVOMEX_ID has a non-null exposure for the hazard. Only
                                     ' then must the field hold 0 or 100.
-                                    If Not GeoDsetOrg.Tables("az_area_Exp").Select("DORVOMEX_ID=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value & " AND " & CurColumnsName.Replace("c3", "") & "_Exposure Is Not Null", "").Length < 1 Then
+                                    If Not GeoDsetOrg.Tables("az_area_Exp").Select("DORVOMEX_ID=" & dgvDataValidation.Item(UniqueField, row.Index).Value & " AND " & CurColumnsName.Replace("c3", "") & "_Exposure Is Not Null", "").Length < 1 Then
                                         If dgvDataValidation.Item(col.Index, row.Index).Value Is DBNull.Value Then
                                             HasIssue = True
                                             ErrorMessage = "Village is exposed by " & GetHazardName(CurColumnsName.Replace("c3", "")) & " hazard but in the EWS field, it contained null value."
@@ -528,7 +528,7 @@ Public Class frmDataValidation
                                     End If
                                 End If
                                 If CurColumnsName.Contains("c6") Then
-                                    If Not GeoDsetOrg.Tables("az_area_Exp").Select("DORVOMEX_ID=" & dgvDataValidation.Item(UniqeColumns, row.Index).Value & " AND " & CurColumnsName.Replace("c6", "") & "_Exposure Is Not Null", "").Length < 1 Then
+                                    If Not GeoDsetOrg.Tables("az_area_Exp").Select("DORVOMEX_ID=" & dgvDataValidation.Item(UniqueField, row.Index).Value & " AND " & CurColumnsName.Replace("c6", "") & "_Exposure Is Not Null", "").Length < 1 Then
                                         If dgvDataValidation.Item(col.Index, row.Index).Value Is DBNull.Value Then
                                             HasIssue = True
                                             ErrorMessage = "Village is exposed by " & GetHazardName(CurColumnsName.Replace("c6", "")) & " hazard but safe haven field contained null value."
@@ -544,7 +544,7 @@ Public Class frmDataValidation
                                 End If
                             End If
                             If HasIssue = True Then
-                                HasIssue = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                                HasIssue = AddError(drInforType("IssuesType"), dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                             End If
                         End If
                     End If
@@ -562,7 +562,7 @@ Public Class frmDataValidation
                     End If
 
                     If HasIssue = True Then
-                        HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                        HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                     End If
 
                     'When hq is updated, it means the disaster done and relief provided ... ex. HQ 1 
@@ -578,7 +578,7 @@ Public Class frmDataValidation
                         End If
 
                         If HasIssue = True Then
-                            HasIssue = AddError("Warning", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Warning", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
@@ -591,7 +591,7 @@ Public Class frmDataValidation
                         ' p2b 55 is logged.
                         If Not (IsDBNull(row.Cells("p1").Value) Or IsDBNull(row.Cells("p2a").Value) Or IsDBNull(row.Cells("p2b").Value)) AndAlso row.Cells("p1").Value <> (row.Cells("p2a").Value + row.Cells("p2b").Value) Then
                             ErrorMessage = "The total number of people in the living zone does not match the number of males + females."
-                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
 
                         ' Null house counts are set to 0 through the grid, which also writes 0
@@ -615,7 +615,7 @@ Public Class frmDataValidation
                         ' A zone whose five house counts are all 0 or null is logged.
                         If (row.Cells("h1a").Value + row.Cells("h1b").Value + row.Cells("h1c").Value + row.Cells("h1d").Value + row.Cells("h1e").Value) = 0 Then
                             ErrorMessage = "The total number of houses in the living zone is 0."
-                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
 
 
@@ -623,7 +623,7 @@ Public Class frmDataValidation
                         ' 20 match p1 120.
                         If Not (IsDBNull(row.Cells("p1").Value) Or IsDBNull(row.Cells("p2c").Value) Or IsDBNull(row.Cells("p2d").Value) Or IsDBNull(row.Cells("p2e").Value)) AndAlso row.Cells("p1").Value <> (row.Cells("p2c").Value + row.Cells("p2d").Value + row.Cells("p2e").Value) Then
                             ErrorMessage = "The total number of people in the living zone does not match the number of Childrens (<12 yrs) + Adults (12 to 60 yrs) + Senior Citizen (>60 yrs)."
-                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
@@ -632,11 +632,11 @@ Public Class frmDataValidation
                         ' and Pending, checked next, needs none. Other statuses are not checked.
                         If row.Cells("caltetro_status").Value = "Completed" And DsetValidation.Tables("activity_zone").Select("dorvomex_id=" & row.Cells("dorvomex_id").Value).Length = 0 Then
                             ErrorMessage = "The CALTETRO has been completed but settlement does not have any corresponding data into activity zone layer"
-                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                         If row.Cells("caltetro_status").Value = "Pending" And DsetValidation.Tables("activity_zone").Select("dorvomex_id=" & row.Cells("dorvomex_id").Value).Length > 0 Then
                             ErrorMessage = "The CALTETRO status shows as pending but settlement has the corresponding data into activity zone layer"
-                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqeColumns, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
+                            HasIssue = AddError("Error", dgvDataValidation.Tag, dgvDataValidation.Item("OBJECTID", row.Index).Value, dgvDataValidation.Item(UniqueField, row.Index).Value, col.Name, GetValue, ErrorMessage, col.Index & "-" & row.Index, row.Cells(col.Name), dgvDataValidation.Item(col.Index, row.Index))
                         End If
                     End If
 
