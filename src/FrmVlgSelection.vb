@@ -33,7 +33,6 @@ Public Class FrmVlgSelection
             Next
             ' Drops the leading comma, e.g. ",12,15" becomes "12,15".
             SelectedVLGs = SelectedVLGs.Substring(1, SelectedVLGs.Length - 1)
-            SelectedVLGs = SelectedVLGs.Substring(0, SelectedVLGs.Length)
         Else ' No row is selected
             ' The 25-row cap applies only when nothing is selected; a selection of any size
             ' passes.
@@ -48,7 +47,6 @@ Public Class FrmVlgSelection
                         SelectedVLGs = SelectedVLGs & "," & row.Cells("DORVOMEX_ID").Value
                     Next
                     SelectedVLGs = SelectedVLGs.Substring(1, SelectedVLGs.Length - 1)
-                    SelectedVLGs = SelectedVLGs.Substring(0, SelectedVLGs.Length)
                 Else
                     MessageBox.Show("Kindly select atleast one row from the table in order to export data into Ms word / PDF file.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
