@@ -72,7 +72,7 @@ Public Class FrmVlgSelection
                             Application.DoEvents()
                             ' Declared as Object so both column types can share the property
                             ' settings below through late binding.
-                            Dim col As Object = New Object
+                            Dim col As Object
                             ' Writes the default back into the settings row, so DBManageDset
                             ' itself changes.
                             If DtRows("dgvColumnType") Is DBNull.Value Then DtRows("dgvColumnType") = ""
