@@ -1,4 +1,3 @@
-Imports GeoDBClass
 Imports System.Data
 Imports System.Data.OleDb
 Imports System.Collections.Generic
