@@ -5,8 +5,8 @@ Imports System.Linq
 
 Public Class frmCustomized
     Private FrmMeMdi As FrmMain
-    Private CustDBManageDset = New DataSet("CustDBManageDset")
-    Private CustGeoDsetOrg = New DataSet("CustGeoDsetOrg")
+    Private CustDBManageDset As New DataSet("CustDBManageDset")
+    Private CustGeoDsetOrg As New DataSet("CustGeoDsetOrg")
 
     Private Sub frmCustomized_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim result
