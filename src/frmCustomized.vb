@@ -224,7 +224,7 @@ Public Class frmCustomized
     Private Sub btnExit_Click(sender As System.Object, e As System.EventArgs) Handles btnExit.Click
         Me.Close()
     End Sub
-    Private Function MakeDuplicateTable(ByVal SourceDataTable As DataTable, ByVal Columns As String) As DataTable
+    Private Function MakeDistinctTable(ByVal SourceDataTable As DataTable, ByVal Columns As String) As DataTable
         Dim DistinctView As DataView = New DataView(SourceDataTable)
         ' Returns only the listed columns, with rows that are duplicates over those columns
         ' removed. Every listed name must be a column of the source table.
@@ -268,7 +268,7 @@ Public Class frmCustomized
             Exit Sub
         End If
         '--- Fill grid
-        FillGrid_WithCheck(MakeDuplicateTable(CustGeoDsetOrg.Tables("Analysis"), SelColumns), dgv1, "DORVOMEX_ID", System.ComponentModel.ListSortDirection.Ascending)
+        FillGrid_WithCheck(MakeDistinctTable(CustGeoDsetOrg.Tables("Analysis"), SelColumns), dgv1, "DORVOMEX_ID", System.ComponentModel.ListSortDirection.Ascending)
         SetSettingDGV(dgv1)
         Application.DoEvents()
 
@@ -283,7 +283,7 @@ Public Class frmCustomized
         ' Every settlement column is exported, so only rows identical in all columns are merged.
         SelColumnsSE = SelColumnsSE.Substring(1, SelColumnsSE.Length - 1)
 
-        FillGrid_WithCheck(MakeDuplicateTable(CustGeoDsetOrg.Tables("Settlement_Exposure"), SelColumnsSE), dgv2, "DORVOMEX ID", System.ComponentModel.ListSortDirection.Ascending)
+        FillGrid_WithCheck(MakeDistinctTable(CustGeoDsetOrg.Tables("Settlement_Exposure"), SelColumnsSE), dgv2, "DORVOMEX ID", System.ComponentModel.ListSortDirection.Ascending)
         SetSettingDGV1(dgv2)
         Application.DoEvents()
 
