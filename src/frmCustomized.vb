@@ -228,8 +228,7 @@ Public Class frmCustomized
         Dim DistinctView As DataView = New DataView(SourceDataTable)
         ' Returns only the listed columns, with rows that are duplicates over those columns
         ' removed. Every listed name must be a column of the source table.
-        Dim TableSchemaOnly As DataTable = DistinctView.ToTable(True, Columns.Split(","))
-        Return TableSchemaOnly
+        Return DistinctView.ToTable(True, Columns.Split(","))
     End Function
     Private Sub btnExport_Click(sender As System.Object, e As System.EventArgs) Handles btnExport.Click
         '--- Check select column
