@@ -47,8 +47,7 @@ Public Class frmCustomized
                     If CustGeoDsetOrg.Tables("Analysis").Columns(lRow("FieldName")) Is Nothing Then CustGeoDsetOrg.Tables("Analysis").Columns.Add(lRow("FieldName"))
                 Next
 
-                Dim HazardWeightages As New DataTable
-                HazardWeightages = OpenDataTable("Hazard_Weightages", "SELECT * FROM Hazard_Weightages ORDER BY HazardName", Nothing)
+                Dim HazardWeightages As DataTable = OpenDataTable("Hazard_Weightages", "SELECT * FROM Hazard_Weightages ORDER BY HazardName", Nothing)
 
                 For Each pRow As DataRow In HazardWeightages.Rows
                     ' Each suffix begins with " - " and is appended to the hazard name. For
