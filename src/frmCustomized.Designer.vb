@@ -241,7 +241,6 @@ Partial Class frmCustomized
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents btnExport As System.Windows.Forms.Button
     Friend WithEvents btnExit As System.Windows.Forms.Button
-    Friend WithEvents dgv As System.Windows.Forms.DataGridView
     Friend WithEvents dgv1 As ADGV.AdvancedDataGridView
     Friend WithEvents dgv2 As ADGV.AdvancedDataGridView
 End Class
