@@ -159,7 +159,7 @@ Public Class frmCustomized
     ''' <summary>
     ''' Headers are set to the raw column names, for tables with no Analysis_Man metadata.
     ''' </summary>
-    Private Function SetSettingDGV1(MyCtl As Windows.Forms.Control) As Boolean
+    Private Function SetSettingDGVRawHeaders(MyCtl As Windows.Forms.Control) As Boolean
         Try
             With CType(MyCtl, ADGV.AdvancedDataGridView)
                 For Each mCol As DataGridViewColumn In .Columns
@@ -282,7 +282,7 @@ Public Class frmCustomized
         SelColumnsSE = SelColumnsSE.Substring(1, SelColumnsSE.Length - 1)
 
         FillGrid_WithCheck(MakeDistinctTable(CustGeoDsetOrg.Tables("Settlement_Exposure"), SelColumnsSE), dgv2, "DORVOMEX ID", System.ComponentModel.ListSortDirection.Ascending)
-        SetSettingDGV1(dgv2)
+        SetSettingDGVRawHeaders(dgv2)
         Application.DoEvents()
 
         '--- Export grid 2
