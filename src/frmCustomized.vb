@@ -1,4 +1,3 @@
-Imports GeoDBClass
 Imports System.Data
 Imports System.Data.OleDb
 Imports System.Collections.Generic
@@ -6,8 +5,8 @@ Imports System.Linq
 
 Public Class frmCustomized
     Private FrmMeMdi As FrmMain
-    Private CustDBManageDset = New DataSet("CustDBManageDset")
-    Private CustGeoDsetOrg = New DataSet("CustGeoDsetOrg")
+    Private CustDBManageDset As New DataSet("CustDBManageDset")
+    Private CustGeoDsetOrg As New DataSet("CustGeoDsetOrg")
 
     Private Sub frmCustomized_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim result
@@ -48,8 +47,7 @@ Public Class frmCustomized
                     If CustGeoDsetOrg.Tables("Analysis").Columns(lRow("FieldName")) Is Nothing Then CustGeoDsetOrg.Tables("Analysis").Columns.Add(lRow("FieldName"))
                 Next
 
-                Dim HazardWeightages As New DataTable
-                HazardWeightages = OpenDataTable("Hazard_Weightages", "SELECT * FROM Hazard_Weightages ORDER BY HazardName", Nothing)
+                Dim HazardWeightages As DataTable = OpenDataTable("Hazard_Weightages", "SELECT * FROM Hazard_Weightages ORDER BY HazardName", Nothing)
 
                 For Each pRow As DataRow In HazardWeightages.Rows
                     ' Each suffix begins with " - " and is appended to the hazard name. For
@@ -161,7 +159,7 @@ Public Class frmCustomized
     ''' <summary>
     ''' Headers are set to the raw column names, for tables with no Analysis_Man metadata.
     ''' </summary>
-    Private Function SetSettingDGV1(MyCtl As Windows.Forms.Control) As Boolean
+    Private Function SetSettingDGVRawHeaders(MyCtl As Windows.Forms.Control) As Boolean
         Try
             With CType(MyCtl, ADGV.AdvancedDataGridView)
                 For Each mCol As DataGridViewColumn In .Columns
@@ -225,12 +223,11 @@ Public Class frmCustomized
     Private Sub btnExit_Click(sender As System.Object, e As System.EventArgs) Handles btnExit.Click
         Me.Close()
     End Sub
-    Private Function MakeDuplicateTable(ByVal SourceDataTable As DataTable, ByVal Columns As String) As DataTable
+    Private Function MakeDistinctTable(ByVal SourceDataTable As DataTable, ByVal Columns As String) As DataTable
         Dim DistinctView As DataView = New DataView(SourceDataTable)
         ' Returns only the listed columns, with rows that are duplicates over those columns
         ' removed. Every listed name must be a column of the source table.
-        Dim TableSchemaOnly As DataTable = DistinctView.ToTable(True, Columns.Split(","))
-        Return TableSchemaOnly
+        Return DistinctView.ToTable(True, Columns.Split(","))
     End Function
     Private Sub btnExport_Click(sender As System.Object, e As System.EventArgs) Handles btnExport.Click
         '--- Check select column
@@ -269,7 +266,7 @@ Public Class frmCustomized
             Exit Sub
         End If
         '--- Fill grid
-        FillGrid_WithCheck(MakeDuplicateTable(CustGeoDsetOrg.Tables("Analysis"), SelColumns), dgv1, "DORVOMEX_ID", System.ComponentModel.ListSortDirection.Ascending)
+        FillGrid_WithCheck(MakeDistinctTable(CustGeoDsetOrg.Tables("Analysis"), SelColumns), dgv1, "DORVOMEX_ID", System.ComponentModel.ListSortDirection.Ascending)
         SetSettingDGV(dgv1)
         Application.DoEvents()
 
@@ -284,8 +281,8 @@ Public Class frmCustomized
         ' Every settlement column is exported, so only rows identical in all columns are merged.
         SelColumnsSE = SelColumnsSE.Substring(1, SelColumnsSE.Length - 1)
 
-        FillGrid_WithCheck(MakeDuplicateTable(CustGeoDsetOrg.Tables("Settlement_Exposure"), SelColumnsSE), dgv2, "DORVOMEX ID", System.ComponentModel.ListSortDirection.Ascending)
-        SetSettingDGV1(dgv2)
+        FillGrid_WithCheck(MakeDistinctTable(CustGeoDsetOrg.Tables("Settlement_Exposure"), SelColumnsSE), dgv2, "DORVOMEX ID", System.ComponentModel.ListSortDirection.Ascending)
+        SetSettingDGVRawHeaders(dgv2)
         Application.DoEvents()
 
         '--- Export grid 2
