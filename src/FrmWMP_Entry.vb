@@ -16,7 +16,7 @@ Public Class FrmWMP_Entry
     Dim DSet As New DataSet
     Dim FrmMeMdi As FrmMain
 
-    Private Sub FrmUserManagementNew_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Private Sub FrmWMP_Entry_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         SetToolBarStatus(Me, tlbState, TableName)
     End Sub
 
@@ -519,7 +519,7 @@ Public Class FrmWMP_Entry
         End If
     End Sub
 
-    Private Sub FrmUserManagementNew_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmWMP_Entry_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         Dim MdiForm As FrmMain = Me.ParentForm
         ' KeyPreview lets the form see Escape first. When Cancel is disabled Escape closes the
@@ -533,7 +533,7 @@ Public Class FrmWMP_Entry
         End If
     End Sub
 
-    Private Sub FrmUserManagementNew_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmWMP_Entry_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             FrmMeMdi = CType(Me.MdiParent, FrmMain)
             Call FillGride()
