@@ -3,7 +3,7 @@ Public Class FrmWMP_DataExport
     Dim FrmMeMdi As FrmMain
     Dim dSetMain As New DataSet
 
-    Private Sub FrmChangePassWord_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmWMP_DataExport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
 
             GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
@@ -118,7 +118,7 @@ Public Class FrmWMP_DataExport
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles rbSynchronization.CheckedChanged
+    Private Sub rbSynchronization_CheckedChanged(sender As Object, e As EventArgs) Handles rbSynchronization.CheckedChanged
 
     End Sub
 
