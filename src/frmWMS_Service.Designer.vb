@@ -25,7 +25,7 @@ Partial Class frmWMS_Service
         Me.components = New System.ComponentModel.Container()
         Me.btnStart = New System.Windows.Forms.Button()
         Me.btnStop = New System.Windows.Forms.Button()
-        Me.TimerEmail = New System.Windows.Forms.Timer(Me.components)
+        Me.TimerImport = New System.Windows.Forms.Timer(Me.components)
         Me.btnClose = New System.Windows.Forms.Button()
         Me.lblTime = New System.Windows.Forms.Label()
         Me.SuspendLayout()
@@ -48,10 +48,10 @@ Partial Class frmWMS_Service
         Me.btnStop.Text = "S&top"
         Me.btnStop.UseVisualStyleBackColor = True
         '
-        'TimerEmail
+        'TimerImport
         '
-        Me.TimerEmail.Enabled = True
-        Me.TimerEmail.Interval = 5000
+        Me.TimerImport.Enabled = True
+        Me.TimerImport.Interval = 5000
         '
         'btnClose
         '
@@ -91,7 +91,7 @@ Partial Class frmWMS_Service
     End Sub
     Friend WithEvents btnStart As System.Windows.Forms.Button
     Friend WithEvents btnStop As System.Windows.Forms.Button
-    Friend WithEvents TimerEmail As System.Windows.Forms.Timer
+    Friend WithEvents TimerImport As System.Windows.Forms.Timer
     Friend WithEvents btnClose As System.Windows.Forms.Button
     Friend WithEvents lblTime As System.Windows.Forms.Label
 End Class

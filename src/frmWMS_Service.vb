@@ -2,14 +2,14 @@ Imports System.Data.OleDb
 Public Class frmWMS_Service
     Private TimerStop As Boolean
 
-    Private Sub TimerEmail_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerEmail.Tick
+    Private Sub TimerImport_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerImport.Tick
         Try
             ' The timer is off while importing so no second tick starts mid-run; Finally turns it
             ' back on unless Stop was pressed meanwhile.
-            TimerEmail.Enabled = False
+            TimerImport.Enabled = False
             lblTime.Text = Date.Now
             ' The first tick comes after 5 seconds; after that, ticks come hourly (3,600,000 ms).
-            Me.TimerEmail.Interval = 3600000
+            Me.TimerImport.Interval = 3600000
             Dim objWMP As New WMP
             ' The cutoff is eight days before today's midnight, e.g. a run on the 10th gives the
             ' 2nd.
@@ -21,20 +21,20 @@ Public Class frmWMS_Service
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
-            TimerEmail.Enabled = Not TimerStop
+            TimerImport.Enabled = Not TimerStop
         End Try
     End Sub
 
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
         Application.DoEvents()
-        Me.TimerEmail.Interval = 5000
-        Me.TimerEmail.Enabled = True
+        Me.TimerImport.Interval = 5000
+        Me.TimerImport.Enabled = True
         TimerStop = False
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
         Application.DoEvents()
-        Me.TimerEmail.Enabled = False
+        Me.TimerImport.Enabled = False
         TimerStop = True
     End Sub
 

@@ -156,7 +156,7 @@ Imports DocumentFormat.OpenXml.Spreadsheet
             New Object() {Today.AddDays(-2), "No", 5.0, 120.5, "No", 3.5, "NW", 2.0, -8.5, "Yes", "No", 0.0},
             New Object() {Today.AddDays(-1), "Yes", 10.0, 130.0, "Yes", 4.0, "N", 1.0, -10.0, "Yes", "Yes", 2.5}})
         Assert.IsEmpty(Messages)
-        Assert.IsFalse(Frm.TimerEmail.Enabled)
+        Assert.IsFalse(Frm.TimerImport.Enabled)
 
         Dim Rows As DataTable = OpenDataTable("T", "Select * from WMP order by Observation_Date")
         Assert.AreEqual(2, Rows.Rows.Count)
@@ -193,7 +193,7 @@ Imports DocumentFormat.OpenXml.Spreadsheet
             Threading.Thread.Sleep(50)
         End While
         Assert.AreEqual(1, Messages.Count)
-        Assert.IsFalse(Frm.TimerEmail.Enabled)
+        Assert.IsFalse(Frm.TimerImport.Enabled)
     End Sub
 
     <Test> Public Sub ADoubleClickOnAFilteredGridLoadsThatRow()
