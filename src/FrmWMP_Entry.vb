@@ -258,7 +258,7 @@ Public Class FrmWMP_Entry
     End Sub
 
     Public Sub procCancel()
-        SetToolBarStatus(Me, 0, "")
+        SetToolBarStatus(Me, ToolbarState.StateFind, "")
         SetState(4) = 0
         tlbState = ToolbarState.StateFind
         SetStatusMessage("", Me)
