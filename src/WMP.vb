@@ -55,9 +55,9 @@ Public Class WMP
         ' Order matters: "calmly" goes before "calm", and "m/s" and "cm" before "m/" and "m", or
         ' leftovers such as "ly" or "/s" stay. For example, "3,5cm" becomes "3.5" and "5 m/s"
         ' becomes "5".
-        value = value.ToString.Replace("light", "").Replace("calmly", "").Replace("calm", "").Replace("m/s", "").Replace(",", ".").Replace("`", "").Replace("m/", "").Replace("cm", "").Replace("m", "").Replace("/", "").Trim
-        value = value.ToString.Replace("Calm", "").Replace("Cal", "").Replace("?", "").Replace("STARTED", "").Trim
-        Return value.ToString.Replace("NIL", "").Trim
+        value = value.Replace("light", "").Replace("calmly", "").Replace("calm", "").Replace("m/s", "").Replace(",", ".").Replace("`", "").Replace("m/", "").Replace("cm", "").Replace("m", "").Replace("/", "").Trim
+        value = value.Replace("Calm", "").Replace("Cal", "").Replace("?", "").Replace("STARTED", "").Trim
+        Return value.Replace("NIL", "").Trim
     End Function
     Public Function Upload_Data(ObservationDate As Date, Country As String) As Boolean
         Dim SourceDs As DataSet = New DataSet
@@ -186,9 +186,9 @@ Public Class WMP
         Dim strConn As String
         ' A name without a dot makes Substring(-1) throw.
         If FileName.Substring(FileName.LastIndexOf("."c)).ToLower() = ".xlsx" Then
-            strConn = Convert.ToString(Convert.ToString("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=") & FileName & ";Extended Properties=""Excel 12.0;HDR=") & HDR & ";IMEX=0"""
+            strConn = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & FileName & ";Extended Properties=""Excel 12.0;HDR=" & HDR & ";IMEX=0"""
         Else
-            strConn = Convert.ToString(Convert.ToString("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=") & FileName & ";Extended Properties=""Excel 8.0;HDR=") & HDR & ";IMEX=0"""
+            strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FileName & ";Extended Properties=""Excel 8.0;HDR=" & HDR & ";IMEX=0"""
         End If
         Dim ds As DataSet = New DataSet()
         Using conn As OleDb.OleDbConnection = New OleDb.OleDbConnection(strConn)
@@ -200,7 +200,7 @@ Public Class WMP
                     Try
                         ' A sheet whose name contains this text is not loaded.
                         If Not sheet.Contains("La''l$'") Then
-                            Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand(Convert.ToString("SELECT * FROM [") & sheet & "]", conn)
+                            Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand("SELECT * FROM [" & sheet & "]", conn)
                             cmd.CommandType = CommandType.Text
                             Dim outputTable As DataTable = New DataTable(sheet)
                             ' The table keeps the raw sheet name, including "$" and quotes, which
