@@ -72,13 +72,12 @@ Public Class FrmWMP_DataExport
             Try
                 If rbSynchronization.Checked = True Then
                     GenerateConStr("WMS", "SQL")
-                    Dim deleteResult As Object
                     ' Quotes are doubled so each ID stays one SQL literal, e.g. A and B'C give
                     ' A','B''C inside ('...').
                     Dim str As Object = String.Join("','", dSet.Tables("WMP_Source").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
                     OpenDataSet("WMP_Dest", "Select Global_ID from WMP where Global_ID in ('" & str & "')", dSet)
                     If dSet.Tables("WMP_Dest").Rows.Count >= 1 AndAlso MessageBox.Show(dSet.Tables("WMP_Dest").Rows.Count & " record(s) already exist on the server. Do you want to replce existing record(s) with the latest?", "Question?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                        deleteResult = ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & str & "')")
+                        ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & str & "')")
                         ' Rows with a null Global_ID are never uploaded.
                         dRows = dSet.Tables("WMP_Source").Select("Global_ID is not null", "Global_ID")
                     Else

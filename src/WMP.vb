@@ -22,13 +22,11 @@ Public Class WMP
 
             'Creating Empty Table 
             GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
-            wmpDT = New DataTable
             wmpDT = OpenDataTable("WMP", "Select * from WMP where id=0", Nothing)
             wmpMasterDT = OpenDataTable("WM_Vlg_Master", "Select * from WM_Vlg_Master", Nothing)
             'Get list of Excel files to process
             For Each file As String In Directory.GetFiles(FolderPath, "*.xlsx")
-                Dim ds As DataSet = New DataSet
-                ds = ImportExcelXLS(file, True)
+                Dim ds As DataSet = ImportExcelXLS(file, True)
                 MergeTables(ds, Country, ObservationDate)
             Next
             If wmpDT.Rows.Count >= 1 Then
@@ -40,7 +38,7 @@ Public Class WMP
                     ' ObservationDate on, so a re-import replaces them instead of duplicating
                     ' them. Country must be the two-letter prefix to match.
                     Dim Qry = "DELETE * FROM WMP where Left(DORVOMEX_ID,2)='" & Replace(Country, "'", "''") & "' and Observation_Date>=#" & Format(ObservationDate, "dd/MMM/yyyy") & "#"
-                    Dim lRet As Long = ExecuteQuery(Qry)
+                    ExecuteQuery(Qry)
                     For Each dr As DataRow In wmpDT.Select("Observation_Date>='" & ObservationDate & "'")
                         dr.SetAdded()
                     Next
@@ -61,7 +59,6 @@ Public Class WMP
     End Function
     Public Function Upload_Data(ObservationDate As Date, Country As String) As Boolean
         Dim SourceDs As DataSet = New DataSet
-        Dim RecAff As Object
         GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
         Dim SqlStr As String = "Select * from WMP where Left(DORVOMEX_ID,2)='" & Replace(Country, "'", "''") & "' and Observation_Date>=#" & Format(ObservationDate, "dd/MMM/yyyy") & "#"
         OpenDataSet("WMP_Source", SqlStr, SourceDs)
@@ -74,7 +71,7 @@ Public Class WMP
             Dim Delid = String.Join("','", SourceDs.Tables("WMP_Source").AsEnumerable().Select(Function(row) row.Item("Global_ID").ToString.Replace("'", "''")).ToArray)
             OpenDataSet("WMP_Dest", "Select Global_ID from WMP where Global_ID in ('" & Delid & "')", SourceDs)
             If SourceDs.Tables("WMP_Dest").Rows.Count >= 1 Then
-                RecAff = ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & Delid & "')")
+                ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & Delid & "')")
             End If
 
             drArr = SourceDs.Tables("WMP_Source").Select("Global_ID is not null", "Global_ID")
@@ -93,7 +90,7 @@ Public Class WMP
                 NewID_Start += 1
             Next
             SourceDs.Tables("WMP_Source").TableName = "WMP"
-            RecAff = UpdateDataTable(SourceDs.Tables("WMP"), "")
+            UpdateDataTable(SourceDs.Tables("WMP"), "")
             ' Switches back to the local database after the central upload.
             GenerateConStr(Application.StartupPath & "\caltetro.db", "Access")
 
@@ -206,7 +203,7 @@ Public Class WMP
                             ' The table keeps the raw sheet name, including "$" and quotes, which
                             ' MergeTables strips.
                             ds.Tables.Add(outputTable)
-                            Dim availableQty = New OleDb.OleDbDataAdapter(cmd).Fill(outputTable)
+                            Call New OleDb.OleDbDataAdapter(cmd).Fill(outputTable)
                         Else
 
                         End If
