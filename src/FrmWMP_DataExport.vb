@@ -56,17 +56,17 @@ Public Class FrmWMP_DataExport
         If rbGenerateFile.Checked = True Then
             Dim fb As New FolderBrowserDialog
             fb.SelectedPath = Application.StartupPath
-            Dim dirPath As String = String.Empty
+            Dim filePath As String = String.Empty
             If fb.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ' The file is named after the first row's two-character prefix only, even if the
                 ' day holds several countries.
-                dirPath = fb.SelectedPath & "\" & dSet.Tables("WMP_Source").Rows(0)("DORVOMEX_ID").ToString.Substring(0, 2) & "_" & ConvertDateToLong(dtObservationDate.Value.Date) & ".wmp"
-                If IO.File.Exists(dirPath) = True Then
+                filePath = fb.SelectedPath & "\" & dSet.Tables("WMP_Source").Rows(0)("DORVOMEX_ID").ToString.Substring(0, 2) & "_" & ConvertDateToLong(dtObservationDate.Value.Date) & ".wmp"
+                If IO.File.Exists(filePath) = True Then
                     If MessageBox.Show("The file already exists in the selected directory, containing data of the given date. Do you want to replace it?", "Question", MessageBoxButtons.YesNo, MessageBoxIcon.Question) _
                     = Windows.Forms.DialogResult.No Then Exit Sub
                 End If
                 ' The schema is written with the data so that column types are kept in the file.
-                dSet.WriteXml(dirPath, XmlWriteMode.WriteSchema)
+                dSet.WriteXml(filePath, XmlWriteMode.WriteSchema)
             End If
         Else
             Try
@@ -74,17 +74,17 @@ Public Class FrmWMP_DataExport
                     GenerateConStr("WMS", "SQL")
                     ' Quotes are doubled so each ID stays one SQL literal, e.g. A and B'C give
                     ' A','B''C inside ('...').
-                    Dim str As Object = String.Join("','", dSet.Tables("WMP_Source").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
-                    OpenDataSet("WMP_Dest", "Select Global_ID from WMP where Global_ID in ('" & str & "')", dSet)
+                    Dim sourceIds As Object = String.Join("','", dSet.Tables("WMP_Source").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
+                    OpenDataSet("WMP_Dest", "Select Global_ID from WMP where Global_ID in ('" & sourceIds & "')", dSet)
                     If dSet.Tables("WMP_Dest").Rows.Count >= 1 AndAlso MessageBox.Show(dSet.Tables("WMP_Dest").Rows.Count & " record(s) already exist on the server. Do you want to replce existing record(s) with the latest?", "Question?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                        ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & str & "')")
+                        ExecuteQuery("Delete from WMP WHERE Global_ID in ('" & sourceIds & "')")
                         ' Rows with a null Global_ID are never uploaded.
                         dRows = dSet.Tables("WMP_Source").Select("Global_ID is not null", "Global_ID")
                     Else
-                        Dim str1 As Object = String.Join("','", dSet.Tables("WMP_Dest").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
+                        Dim existingIds As Object = String.Join("','", dSet.Tables("WMP_Dest").AsEnumerable().Select(Function(row) row("Global_ID").ToString.Replace("'", "''")).ToArray)
                         ' If nothing exists on the server, this list is empty and every row with a
                         ' Global_ID other than an empty one is uploaded.
-                        dRows = dSet.Tables("WMP_Source").Select("Global_ID not in ('" & str1 & "')", "Global_ID")
+                        dRows = dSet.Tables("WMP_Source").Select("Global_ID not in ('" & existingIds & "')", "Global_ID")
                     End If
                 End If
 
