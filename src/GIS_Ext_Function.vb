@@ -11,7 +11,7 @@ Module GIS_Ext_Function
     ''' Returns the distance in meters and sets DrivingTime in seconds as text. The reply document
     ''' goes into xml only when a distance was found; otherwise xml stays as the caller passed it.
     ''' </summary>
-    Public Function GetDistace(ByVal FrmLat As Double, ByVal FrmLong As Double, ByVal ToLat As Double, ByVal ToLong As Double, ByRef Distance As String, ByRef DrivingTime As String, ByRef xml As MSXML2.DOMDocument60) As Double
+    Public Function GetDistance(ByVal FrmLat As Double, ByVal FrmLong As Double, ByVal ToLat As Double, ByVal ToLong As Double, ByRef Distance As String, ByRef DrivingTime As String, ByRef xml As MSXML2.DOMDocument60) As Double
         Dim From_Location, To_Location As String
         Dim distances As MSXML2.IXMLDOMNode
         Dim node_listd, node_listdu As MSXML2.IXMLDOMNodeList
@@ -268,7 +268,7 @@ Module GIS_Ext_Function
     ''' <summary>
     ''' Changes the DataSet in place, so callers can ignore the return value.
     ''' </summary>
-    Private Function RemoveConstrantFromDataset(dset As DataSet) As DataSet
+    Private Function RemoveConstraintsFromDataset(dset As DataSet) As DataSet
         Dim tindx, indx As Integer
         Dim Dtble As DataTable
         Dim DColm As DataColumn
@@ -328,7 +328,7 @@ Module GIS_Ext_Function
                     Dim dtsClone As DataSet = tmpDset.Clone() 'Structure
                     ' Keys and constraints are cleared so that rows imported from later files,
                     ' whose key values ReadXml infers again for each file, do not clash.
-                    RemoveConstrantFromDataset(XML_JK_JK_Distances)
+                    RemoveConstraintsFromDataset(XML_JK_JK_Distances)
 
                 Else
                     For Each dt As DataTable In Manage_Distance(fstr, tmpDset).Tables
@@ -389,7 +389,7 @@ Module GIS_Ext_Function
                         ' Up to five requests per pair, with waits of 500, 800, 1000 and 2000 ms
                         ' between them, while the distance is still "0". After that, "0" is stored
                         ' as the result.
-                        GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                        GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
 
                         'With retry, you're trying some code to see if it works.
                         'If it doesn't work first time, you try it again with a hope that it will.
@@ -397,21 +397,21 @@ Module GIS_Ext_Function
 
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(500)
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(800)
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
 
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(1000)
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
 
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(2000) '2second
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
 
                         dtstBL = AddDataInto_Datatable(dtstBL, drFrmJK("JK_NCode"), drtoJK("JK_NCode"), Distance, DrivingTime)
@@ -487,7 +487,7 @@ Module GIS_Ext_Function
                         Dim drTo As DataRow
                         Dim xml As MSXML2.DOMDocument60 = Nothing
 
-                        GetDistace(distanceDrs("Lat"), distanceDrs("Long"), JKDrs("Lat"), JKDrs("Long"), Distance, DrivingTime, xml)
+                        GetDistance(distanceDrs("Lat"), distanceDrs("Long"), JKDrs("Lat"), JKDrs("Long"), Distance, DrivingTime, xml)
                         drTo = dtsBL.NewRow()
                         drTo("frmJK_NCode") = distanceDrs("JK_NCode")
                         drTo("toJK_NCode") = JKDrs("JK_NCode")
