@@ -46,7 +46,7 @@ Module GIS_Ext_Function
         Else
             ' Only a quota reply or an empty reply forces both outputs to 0. Any other failure
             ' leaves them as the caller passed them, so callers set them to 0 first, and the retry
-            ' checks in TempClass compare against "0".
+            ' checks in FetchJKToJKDistances compare against "0".
             If xmlNew.xml.Contains("OVER_QUERY_LIMIT") Or xmlNew.xml = "" Then
                 Distance = 0
                 DrivingTime = 0
@@ -350,7 +350,7 @@ Module GIS_Ext_Function
     ''' pair is stored in both directions with the same values, and a same-code pair gets 0 and 0
     ''' without a request.
     ''' </summary>
-    Public Function TempClass() As Boolean
+    Public Function FetchJKToJKDistances() As Boolean
         Dim dtstBL As New DataTable
         Dim tblJK As DataTable
         Dim drFrmJK, drtoJK As DataRow
@@ -457,7 +457,7 @@ Module GIS_Ext_Function
     ''' For each LC group, fetches each pair of codes once, smaller code to larger. No reverse row,
     ''' no same-code row and no retry.
     ''' </summary>
-    Public Function TempClass1() As Boolean
+    Public Function FetchJKDistancesByLC() As Boolean
         Dim dreplace As DataTable
         Dim dtsBL As New DataTable
         Dim distanceDrs, frmDrs As DataRow
