@@ -23,12 +23,12 @@ Module GIS_Ext_Function
 
         'Use MSXML object to connect to directions api
 
-        Dim MXfile As New MSXML2.XMLHTTP60
-        MXfile.open("GET", "http://maps.googleapis.com/maps/api/directions/xml?origin=" & From_Location & "&destination=" & To_Location & "&sensor=false", False)
-        MXfile.send()
+        Dim xmlHTTP As New MSXML2.XMLHTTP60
+        xmlHTTP.open("GET", "http://maps.googleapis.com/maps/api/directions/xml?origin=" & From_Location & "&destination=" & To_Location & "&sensor=false", False)
+        xmlHTTP.send()
 
         Dim xmlNew As New MSXML2.DOMDocument60
-        xmlNew.loadXML(MXfile.responseText)
+        xmlNew.loadXML(xmlHTTP.responseText)
 
         'Working code
         node_listd = xmlNew.selectNodes("//distance/value")
@@ -58,7 +58,7 @@ Module GIS_Ext_Function
         node_listd = Nothing
         node_listdu = Nothing
         xmlNew = Nothing
-        MXfile = Nothing
+        xmlHTTP = Nothing
         Return CDbl(Distance)
 
     End Function
@@ -306,14 +306,14 @@ Module GIS_Ext_Function
     ''' file that a failed lookup leaves, are skipped.
     ''' </summary>
     Private Function GetDataFromHDisk()
-        Dim dTBLErrLog = New DataTable
+        Dim tblPairs = New DataTable
         Dim XML_JK_JK_Distances = New DataSet("ABC")
 
-        dTBLErrLog = DCommon.OpenDataTable("JK_to_JK_Distance", "select * from JK_to_JK_Distance", Nothing)
+        tblPairs = DCommon.OpenDataTable("JK_to_JK_Distance", "select * from JK_to_JK_Distance", Nothing)
 
         Dim fstr As String
         Dim tmpDset As DataSet
-        For Each rw As DataRow In dTBLErrLog.Rows
+        For Each rw As DataRow In tblPairs.Rows
             tmpDset = New DataSet
 
             fstr = rw.Item("frmJK_Ncode") & "-" & rw.Item("toJK_Ncode")
@@ -458,13 +458,13 @@ Module GIS_Ext_Function
     ''' no same-code row and no retry.
     ''' </summary>
     Public Function FetchJKDistancesByLC() As Boolean
-        Dim dreplace As DataTable
+        Dim tblLC As DataTable
         Dim dtsBL As New DataTable
-        Dim distanceDrs, frmDrs As DataRow
+        Dim drFrmJK, drLC As DataRow
         Dim tblJK As DataTable
 
-        dreplace = New DataTable
-        dreplace = DCommon.OpenDataTable("LC", "select RC, LC from JK_Details_NewRC a where LC in ('South Mumbai & Goa       ') group by RC, LC", Nothing)
+        tblLC = New DataTable
+        tblLC = DCommon.OpenDataTable("LC", "select RC, LC from JK_Details_NewRC a where LC in ('South Mumbai & Goa       ') group by RC, LC", Nothing)
 
         dtsBL = DCommon.OpenDataTable("JK_Distance_RCNew", "select * from JK_Distance_RCNew", Nothing)
         dtsBL.Columns("ID").AutoIncrement = True
@@ -473,13 +473,13 @@ Module GIS_Ext_Function
         ' reuse existing IDs.
         dtsBL.Columns("ID").AutoIncrementSeed = DCommon.GetNextAutoNo("JK_Distance_RCNew", "ID", "") + 1
 
-        For Each frmDrs In dreplace.Rows
+        For Each drLC In tblLC.Rows
             ' Single quotes in the LC value are doubled to keep the SQL string literal intact.
-            tblJK = DCommon.OpenDataTable("tJKs", "select RC,LC,VC_Name,JK_NCode,JK_Name, Geom.STY lat,Geom.STX long from JK_Details_NewRC where LC='" & frmDrs("LC").ToString().Replace("'", "''") & "' order by JK_NCode", Nothing)
+            tblJK = DCommon.OpenDataTable("tJKs", "select RC,LC,VC_Name,JK_NCode,JK_Name, Geom.STY lat,Geom.STX long from JK_Details_NewRC where LC='" & drLC("LC").ToString().Replace("'", "''") & "' order by JK_NCode", Nothing)
 
-            For Each distanceDrs In tblJK.Rows
+            For Each drFrmJK In tblJK.Rows
                 For Each JKDrs As DataRow In tblJK.Rows
-                    If JKDrs("JK_NCode") > distanceDrs("JK_NCode") Then
+                    If JKDrs("JK_NCode") > drFrmJK("JK_NCode") Then
                         Dim Distance, DrivingTime As String
                         Distance = 0
                         DrivingTime = 0
@@ -487,9 +487,9 @@ Module GIS_Ext_Function
                         Dim drTo As DataRow
                         Dim xml As MSXML2.DOMDocument60 = Nothing
 
-                        GetDistance(distanceDrs("Lat"), distanceDrs("Long"), JKDrs("Lat"), JKDrs("Long"), Distance, DrivingTime, xml)
+                        GetDistance(drFrmJK("Lat"), drFrmJK("Long"), JKDrs("Lat"), JKDrs("Long"), Distance, DrivingTime, xml)
                         drTo = dtsBL.NewRow()
-                        drTo("frmJK_NCode") = distanceDrs("JK_NCode")
+                        drTo("frmJK_NCode") = drFrmJK("JK_NCode")
                         drTo("toJK_NCode") = JKDrs("JK_NCode")
                         drTo("Distances") = Distance
                         drTo("DrivingTime") = DrivingTime
