@@ -13,11 +13,8 @@ Module GIS_Ext_Function
     ''' </summary>
     Public Function GetDistance(ByVal FrmLat As Double, ByVal FrmLong As Double, ByVal ToLat As Double, ByVal ToLong As Double, ByRef Distance As String, ByRef DrivingTime As String, ByRef xml As MSXML2.DOMDocument60) As Double
         Dim From_Location, To_Location As String
-        Dim distances As MSXML2.IXMLDOMNode
         Dim node_listd, node_listdu As MSXML2.IXMLDOMNodeList
         Dim ktn As Long
-        From_Location = ""
-        To_Location = ""
         From_Location = FrmLat & "," & FrmLong
         To_Location = ToLat & "," & ToLong 'http://maps.googleapis.com/maps/api/directions/xml?origin=19.791061,80.435751&destination=19.798429,80.439566&sensor=false
 
@@ -54,7 +51,6 @@ Module GIS_Ext_Function
         End If
         'Driving time in seconds and distance in meters
 
-        distances = Nothing
         node_listd = Nothing
         node_listdu = Nothing
         xmlNew = Nothing
@@ -72,7 +68,6 @@ Module GIS_Ext_Function
         Dim xmlHTTP1 As MSXML2.XMLHTTP60
         Dim XMLDOM1 As MSXML2.DOMDocument60
         Dim Nodes_List As MSXML2.IXMLDOMNodeList
-        Dim node As MSXML2.IXMLDOMNode
         Dim ktn As Short
         Dim XMLDataset As DataSet
 
@@ -135,7 +130,6 @@ Module GIS_Ext_Function
             End If
         End If
 
-        node = Nothing
         Nodes_List = Nothing
         XMLDOM1 = Nothing
         xmlHTTP1 = Nothing
@@ -325,7 +319,6 @@ Module GIS_Ext_Function
                 ' dropped.
                 If XML_JK_JK_Distances.Tables.Count = 0 Then
                     XML_JK_JK_Distances = Manage_Distance(fstr, tmpDset)
-                    Dim dtsClone As DataSet = tmpDset.Clone() 'Structure
                     ' Keys and constraints are cleared so that rows imported from later files,
                     ' whose key values ReadXml infers again for each file, do not clash.
                     RemoveConstraintsFromDataset(XML_JK_JK_Distances)
@@ -463,7 +456,6 @@ Module GIS_Ext_Function
         Dim drFrmJK, drLC As DataRow
         Dim tblJK As DataTable
 
-        tblLC = New DataTable
         tblLC = DCommon.OpenDataTable("LC", "select RC, LC from JK_Details_NewRC a where LC in ('South Mumbai & Goa       ') group by RC, LC", Nothing)
 
         dtsBL = DCommon.OpenDataTable("JK_Distance_RCNew", "select * from JK_Distance_RCNew", Nothing)
