@@ -183,12 +183,10 @@ Module GIS_Ext_Function
             Else
                 dlng = (result >> 1)
             End If
-            lng += CInt(dlng)
+            lng += dlng
             Dim p As LatLng = New LatLng()
-            p.Lat = (CDbl(lat) / CDbl(100000))
-            p.Lon = (CDbl(lng) / CDbl(100000))
-            p.Lat = p.Lat.ToString.Replace("D", "")
-            p.Lon = p.Lon.ToString.Replace("D", "")
+            p.Lat = lat / 100000
+            p.Lon = lng / 100000
             poly.Add(p)
         End While
 
