@@ -11,24 +11,21 @@ Module GIS_Ext_Function
     ''' Returns the distance in meters and sets DrivingTime in seconds as text. The reply document
     ''' goes into xml only when a distance was found; otherwise xml stays as the caller passed it.
     ''' </summary>
-    Public Function GetDistace(ByVal FrmLat As Double, ByVal FrmLong As Double, ByVal ToLat As Double, ByVal ToLong As Double, ByRef Distance As String, ByRef DrivingTime As String, ByRef xml As MSXML2.DOMDocument60) As Double
+    Public Function GetDistance(ByVal FrmLat As Double, ByVal FrmLong As Double, ByVal ToLat As Double, ByVal ToLong As Double, ByRef Distance As String, ByRef DrivingTime As String, ByRef xml As MSXML2.DOMDocument60) As Double
         Dim From_Location, To_Location As String
-        Dim distances As MSXML2.IXMLDOMNode
         Dim node_listd, node_listdu As MSXML2.IXMLDOMNodeList
         Dim ktn As Long
-        From_Location = ""
-        To_Location = ""
         From_Location = FrmLat & "," & FrmLong
         To_Location = ToLat & "," & ToLong 'http://maps.googleapis.com/maps/api/directions/xml?origin=19.791061,80.435751&destination=19.798429,80.439566&sensor=false
 
         'Use MSXML object to connect to directions api
 
-        Dim MXfile As New MSXML2.XMLHTTP60
-        MXfile.open("GET", "http://maps.googleapis.com/maps/api/directions/xml?origin=" & From_Location & "&destination=" & To_Location & "&sensor=false", False)
-        MXfile.send()
+        Dim xmlHTTP As New MSXML2.XMLHTTP60
+        xmlHTTP.open("GET", "http://maps.googleapis.com/maps/api/directions/xml?origin=" & From_Location & "&destination=" & To_Location & "&sensor=false", False)
+        xmlHTTP.send()
 
         Dim xmlNew As New MSXML2.DOMDocument60
-        xmlNew.loadXML(MXfile.responseText)
+        xmlNew.loadXML(xmlHTTP.responseText)
 
         'Working code
         node_listd = xmlNew.selectNodes("//distance/value")
@@ -46,7 +43,7 @@ Module GIS_Ext_Function
         Else
             ' Only a quota reply or an empty reply forces both outputs to 0. Any other failure
             ' leaves them as the caller passed them, so callers set them to 0 first, and the retry
-            ' checks in TempClass compare against "0".
+            ' checks in FetchJKToJKDistances compare against "0".
             If xmlNew.xml.Contains("OVER_QUERY_LIMIT") Or xmlNew.xml = "" Then
                 Distance = 0
                 DrivingTime = 0
@@ -54,11 +51,10 @@ Module GIS_Ext_Function
         End If
         'Driving time in seconds and distance in meters
 
-        distances = Nothing
         node_listd = Nothing
         node_listdu = Nothing
         xmlNew = Nothing
-        MXfile = Nothing
+        xmlHTTP = Nothing
         Return CDbl(Distance)
 
     End Function
@@ -72,7 +68,6 @@ Module GIS_Ext_Function
         Dim xmlHTTP1 As MSXML2.XMLHTTP60
         Dim XMLDOM1 As MSXML2.DOMDocument60
         Dim Nodes_List As MSXML2.IXMLDOMNodeList
-        Dim node As MSXML2.IXMLDOMNode
         Dim ktn As Short
         Dim XMLDataset As DataSet
 
@@ -135,7 +130,6 @@ Module GIS_Ext_Function
             End If
         End If
 
-        node = Nothing
         Nodes_List = Nothing
         XMLDOM1 = Nothing
         xmlHTTP1 = Nothing
@@ -189,12 +183,10 @@ Module GIS_Ext_Function
             Else
                 dlng = (result >> 1)
             End If
-            lng += CInt(dlng)
+            lng += dlng
             Dim p As LatLng = New LatLng()
-            p.Lat = (CDbl(lat) / CDbl(100000))
-            p.Lon = (CDbl(lng) / CDbl(100000))
-            p.Lat = p.Lat.ToString.Replace("D", "")
-            p.Lon = p.Lon.ToString.Replace("D", "")
+            p.Lat = lat / 100000
+            p.Lon = lng / 100000
             poly.Add(p)
         End While
 
@@ -268,7 +260,7 @@ Module GIS_Ext_Function
     ''' <summary>
     ''' Changes the DataSet in place, so callers can ignore the return value.
     ''' </summary>
-    Private Function RemoveConstrantFromDataset(dset As DataSet) As DataSet
+    Private Function RemoveConstraintsFromDataset(dset As DataSet) As DataSet
         Dim tindx, indx As Integer
         Dim Dtble As DataTable
         Dim DColm As DataColumn
@@ -306,14 +298,14 @@ Module GIS_Ext_Function
     ''' file that a failed lookup leaves, are skipped.
     ''' </summary>
     Private Function GetDataFromHDisk()
-        Dim dTBLErrLog = New DataTable
+        Dim tblPairs = New DataTable
         Dim XML_JK_JK_Distances = New DataSet("ABC")
 
-        dTBLErrLog = DCommon.OpenDataTable("JK_to_JK_Distance", "select * from JK_to_JK_Distance", Nothing)
+        tblPairs = DCommon.OpenDataTable("JK_to_JK_Distance", "select * from JK_to_JK_Distance", Nothing)
 
         Dim fstr As String
         Dim tmpDset As DataSet
-        For Each rw As DataRow In dTBLErrLog.Rows
+        For Each rw As DataRow In tblPairs.Rows
             tmpDset = New DataSet
 
             fstr = rw.Item("frmJK_Ncode") & "-" & rw.Item("toJK_Ncode")
@@ -325,10 +317,9 @@ Module GIS_Ext_Function
                 ' dropped.
                 If XML_JK_JK_Distances.Tables.Count = 0 Then
                     XML_JK_JK_Distances = Manage_Distance(fstr, tmpDset)
-                    Dim dtsClone As DataSet = tmpDset.Clone() 'Structure
                     ' Keys and constraints are cleared so that rows imported from later files,
                     ' whose key values ReadXml infers again for each file, do not clash.
-                    RemoveConstrantFromDataset(XML_JK_JK_Distances)
+                    RemoveConstraintsFromDataset(XML_JK_JK_Distances)
 
                 Else
                     For Each dt As DataTable In Manage_Distance(fstr, tmpDset).Tables
@@ -350,7 +341,7 @@ Module GIS_Ext_Function
     ''' pair is stored in both directions with the same values, and a same-code pair gets 0 and 0
     ''' without a request.
     ''' </summary>
-    Public Function TempClass() As Boolean
+    Public Function FetchJKToJKDistances() As Boolean
         Dim dtstBL As New DataTable
         Dim tblJK As DataTable
         Dim drFrmJK, drtoJK As DataRow
@@ -389,7 +380,7 @@ Module GIS_Ext_Function
                         ' Up to five requests per pair, with waits of 500, 800, 1000 and 2000 ms
                         ' between them, while the distance is still "0". After that, "0" is stored
                         ' as the result.
-                        GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                        GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
 
                         'With retry, you're trying some code to see if it works.
                         'If it doesn't work first time, you try it again with a hope that it will.
@@ -397,21 +388,21 @@ Module GIS_Ext_Function
 
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(500)
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(800)
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
 
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(1000)
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
 
                         If Distance = "0" Then
                             System.Threading.Thread.Sleep(2000) '2second
-                            GetDistace(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
+                            GetDistance(drFrmJK("Lat"), drFrmJK("Long"), drtoJK("Lat"), drtoJK("Long"), Distance, DrivingTime, xml)
                         End If
 
                         dtstBL = AddDataInto_Datatable(dtstBL, drFrmJK("JK_NCode"), drtoJK("JK_NCode"), Distance, DrivingTime)
@@ -457,14 +448,13 @@ Module GIS_Ext_Function
     ''' For each LC group, fetches each pair of codes once, smaller code to larger. No reverse row,
     ''' no same-code row and no retry.
     ''' </summary>
-    Public Function TempClass1() As Boolean
-        Dim dreplace As DataTable
+    Public Function FetchJKDistancesByLC() As Boolean
+        Dim tblLC As DataTable
         Dim dtsBL As New DataTable
-        Dim distanceDrs, frmDrs As DataRow
+        Dim drFrmJK, drLC As DataRow
         Dim tblJK As DataTable
 
-        dreplace = New DataTable
-        dreplace = DCommon.OpenDataTable("LC", "select RC, LC from JK_Details_NewRC a where LC in ('South Mumbai & Goa       ') group by RC, LC", Nothing)
+        tblLC = DCommon.OpenDataTable("LC", "select RC, LC from JK_Details_NewRC a where LC in ('South Mumbai & Goa       ') group by RC, LC", Nothing)
 
         dtsBL = DCommon.OpenDataTable("JK_Distance_RCNew", "select * from JK_Distance_RCNew", Nothing)
         dtsBL.Columns("ID").AutoIncrement = True
@@ -473,13 +463,13 @@ Module GIS_Ext_Function
         ' reuse existing IDs.
         dtsBL.Columns("ID").AutoIncrementSeed = DCommon.GetNextAutoNo("JK_Distance_RCNew", "ID", "") + 1
 
-        For Each frmDrs In dreplace.Rows
+        For Each drLC In tblLC.Rows
             ' Single quotes in the LC value are doubled to keep the SQL string literal intact.
-            tblJK = DCommon.OpenDataTable("tJKs", "select RC,LC,VC_Name,JK_NCode,JK_Name, Geom.STY lat,Geom.STX long from JK_Details_NewRC where LC='" & frmDrs("LC").ToString().Replace("'", "''") & "' order by JK_NCode", Nothing)
+            tblJK = DCommon.OpenDataTable("tJKs", "select RC,LC,VC_Name,JK_NCode,JK_Name, Geom.STY lat,Geom.STX long from JK_Details_NewRC where LC='" & drLC("LC").ToString().Replace("'", "''") & "' order by JK_NCode", Nothing)
 
-            For Each distanceDrs In tblJK.Rows
+            For Each drFrmJK In tblJK.Rows
                 For Each JKDrs As DataRow In tblJK.Rows
-                    If JKDrs("JK_NCode") > distanceDrs("JK_NCode") Then
+                    If JKDrs("JK_NCode") > drFrmJK("JK_NCode") Then
                         Dim Distance, DrivingTime As String
                         Distance = 0
                         DrivingTime = 0
@@ -487,9 +477,9 @@ Module GIS_Ext_Function
                         Dim drTo As DataRow
                         Dim xml As MSXML2.DOMDocument60 = Nothing
 
-                        GetDistace(distanceDrs("Lat"), distanceDrs("Long"), JKDrs("Lat"), JKDrs("Long"), Distance, DrivingTime, xml)
+                        GetDistance(drFrmJK("Lat"), drFrmJK("Long"), JKDrs("Lat"), JKDrs("Long"), Distance, DrivingTime, xml)
                         drTo = dtsBL.NewRow()
-                        drTo("frmJK_NCode") = distanceDrs("JK_NCode")
+                        drTo("frmJK_NCode") = drFrmJK("JK_NCode")
                         drTo("toJK_NCode") = JKDrs("JK_NCode")
                         drTo("Distances") = Distance
                         drTo("DrivingTime") = DrivingTime
