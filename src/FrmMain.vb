@@ -43,9 +43,9 @@ Public Class FrmMain
         Dim SideBar As New FrmSideBar
         ShowChild(SideBar)
         With SideBar
-            .CmdNotepad.Text = "&CALTETRO Methodology" : .CmdNotepad.Enabled = True
-            .CmdCalculator.Text = "&Data Validation Doc" : .CmdCalculator.Enabled = True
-            .CmdClient_Details.Text = "Select Database" : .CmdClient_Details.Enabled = True
+            .CmdMethodology.Text = "&CALTETRO Methodology" : .CmdMethodology.Enabled = True
+            .CmdValidationDoc.Text = "&Data Validation Doc" : .CmdValidationDoc.Enabled = True
+            .CmdSelectDatabase.Text = "Select Database" : .CmdSelectDatabase.Enabled = True
         End With
     End Sub
 

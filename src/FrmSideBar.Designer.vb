@@ -29,9 +29,9 @@ Partial Class FrmSideBar
         Me.Image2 = New System.Windows.Forms.PictureBox()
         Me.Frame3 = New System.Windows.Forms.GroupBox()
         Me.Picture1 = New System.Windows.Forms.Panel()
-        Me.CmdNotepad = New System.Windows.Forms.Button()
-        Me.CmdCalculator = New System.Windows.Forms.Button()
-        Me.CmdClient_Details = New System.Windows.Forms.Button()
+        Me.CmdMethodology = New System.Windows.Forms.Button()
+        Me.CmdValidationDoc = New System.Windows.Forms.Button()
+        Me.CmdSelectDatabase = New System.Windows.Forms.Button()
         Me.CmdLogOff = New System.Windows.Forms.Button()
         Me.CmdExit = New System.Windows.Forms.Button()
         Me.Image3 = New System.Windows.Forms.PictureBox()
@@ -167,9 +167,9 @@ Partial Class FrmSideBar
         '
         Me.Picture1.BackColor = System.Drawing.SystemColors.Control
         Me.Picture1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Picture1.Controls.Add(Me.CmdNotepad)
-        Me.Picture1.Controls.Add(Me.CmdCalculator)
-        Me.Picture1.Controls.Add(Me.CmdClient_Details)
+        Me.Picture1.Controls.Add(Me.CmdMethodology)
+        Me.Picture1.Controls.Add(Me.CmdValidationDoc)
+        Me.Picture1.Controls.Add(Me.CmdSelectDatabase)
         Me.Picture1.Controls.Add(Me.CmdLogOff)
         Me.Picture1.Controls.Add(Me.CmdExit)
         Me.Picture1.Cursor = System.Windows.Forms.Cursors.Default
@@ -182,47 +182,47 @@ Partial Class FrmSideBar
         Me.Picture1.TabIndex = 6
         Me.Picture1.TabStop = True
         '
-        'CmdNotepad
+        'CmdMethodology
         '
-        Me.CmdNotepad.BackColor = System.Drawing.SystemColors.Control
-        Me.CmdNotepad.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CmdNotepad.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmdNotepad.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CmdNotepad.Location = New System.Drawing.Point(2, 6)
-        Me.CmdNotepad.Name = "CmdNotepad"
-        Me.CmdNotepad.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CmdNotepad.Size = New System.Drawing.Size(121, 25)
-        Me.CmdNotepad.TabIndex = 0
-        Me.CmdNotepad.Text = "&CALTETRO Methodology"
-        Me.CmdNotepad.UseVisualStyleBackColor = False
+        Me.CmdMethodology.BackColor = System.Drawing.SystemColors.Control
+        Me.CmdMethodology.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmdMethodology.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdMethodology.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CmdMethodology.Location = New System.Drawing.Point(2, 6)
+        Me.CmdMethodology.Name = "CmdMethodology"
+        Me.CmdMethodology.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdMethodology.Size = New System.Drawing.Size(121, 25)
+        Me.CmdMethodology.TabIndex = 0
+        Me.CmdMethodology.Text = "&CALTETRO Methodology"
+        Me.CmdMethodology.UseVisualStyleBackColor = False
         '
-        'CmdCalculator
+        'CmdValidationDoc
         '
-        Me.CmdCalculator.BackColor = System.Drawing.SystemColors.Control
-        Me.CmdCalculator.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CmdCalculator.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmdCalculator.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CmdCalculator.Location = New System.Drawing.Point(2, 34)
-        Me.CmdCalculator.Name = "CmdCalculator"
-        Me.CmdCalculator.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CmdCalculator.Size = New System.Drawing.Size(121, 25)
-        Me.CmdCalculator.TabIndex = 1
-        Me.CmdCalculator.Text = "&Data Validation Doc"
-        Me.CmdCalculator.UseVisualStyleBackColor = False
+        Me.CmdValidationDoc.BackColor = System.Drawing.SystemColors.Control
+        Me.CmdValidationDoc.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmdValidationDoc.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdValidationDoc.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CmdValidationDoc.Location = New System.Drawing.Point(2, 34)
+        Me.CmdValidationDoc.Name = "CmdValidationDoc"
+        Me.CmdValidationDoc.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdValidationDoc.Size = New System.Drawing.Size(121, 25)
+        Me.CmdValidationDoc.TabIndex = 1
+        Me.CmdValidationDoc.Text = "&Data Validation Doc"
+        Me.CmdValidationDoc.UseVisualStyleBackColor = False
         '
-        'CmdClient_Details
+        'CmdSelectDatabase
         '
-        Me.CmdClient_Details.BackColor = System.Drawing.SystemColors.Control
-        Me.CmdClient_Details.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CmdClient_Details.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmdClient_Details.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CmdClient_Details.Location = New System.Drawing.Point(3, 64)
-        Me.CmdClient_Details.Name = "CmdClient_Details"
-        Me.CmdClient_Details.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.CmdClient_Details.Size = New System.Drawing.Size(121, 25)
-        Me.CmdClient_Details.TabIndex = 2
-        Me.CmdClient_Details.Text = "Select Database"
-        Me.CmdClient_Details.UseVisualStyleBackColor = False
+        Me.CmdSelectDatabase.BackColor = System.Drawing.SystemColors.Control
+        Me.CmdSelectDatabase.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmdSelectDatabase.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdSelectDatabase.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.CmdSelectDatabase.Location = New System.Drawing.Point(3, 64)
+        Me.CmdSelectDatabase.Name = "CmdSelectDatabase"
+        Me.CmdSelectDatabase.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmdSelectDatabase.Size = New System.Drawing.Size(121, 25)
+        Me.CmdSelectDatabase.TabIndex = 2
+        Me.CmdSelectDatabase.Text = "Select Database"
+        Me.CmdSelectDatabase.UseVisualStyleBackColor = False
         '
         'CmdLogOff
         '
@@ -458,9 +458,9 @@ Partial Class FrmSideBar
     Public WithEvents Frame1 As System.Windows.Forms.GroupBox
     Public WithEvents TxtUserName As System.Windows.Forms.TextBox
     Public WithEvents Image1 As System.Windows.Forms.PictureBox
-    Public WithEvents CmdNotepad As System.Windows.Forms.Button
-    Public WithEvents CmdCalculator As System.Windows.Forms.Button
-    Public WithEvents CmdClient_Details As System.Windows.Forms.Button
+    Public WithEvents CmdMethodology As System.Windows.Forms.Button
+    Public WithEvents CmdValidationDoc As System.Windows.Forms.Button
+    Public WithEvents CmdSelectDatabase As System.Windows.Forms.Button
     Public WithEvents CmdLogOff As System.Windows.Forms.Button
     Public WithEvents CmdExit As System.Windows.Forms.Button
     Friend WithEvents Timer1 As System.Windows.Forms.Timer

@@ -9,12 +9,12 @@ Public Class FrmSideBar
     End Sub
 
     Private Sub FrmSideBar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.CmdNotepad.Enabled = False
-        Me.CmdCalculator.Enabled = False
-        Me.CmdClient_Details.Enabled = False
-        Me.CmdNotepad.Text = ""
-        Me.CmdCalculator.Text = ""
-        Me.CmdClient_Details.Text = ""
+        Me.CmdMethodology.Enabled = False
+        Me.CmdValidationDoc.Enabled = False
+        Me.CmdSelectDatabase.Enabled = False
+        Me.CmdMethodology.Text = ""
+        Me.CmdValidationDoc.Text = ""
+        Me.CmdSelectDatabase.Text = ""
         TxtUserName.Text = "Logged in as : " & User_ACodes
         ' Date and time formats follow the current culture.
         TxtLogIn.Text = Today.ToShortDateString() & "-" & Format(TimeOfDay, "Long Time")
@@ -76,13 +76,13 @@ Public Class FrmSideBar
         Timer1.Enabled = True
     End Sub
 
-    Private Sub CmdCalculator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCalculator.Click
+    Private Sub CmdValidationDoc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdValidationDoc.Click
         ' Opens the PDF with the system's associated viewer; the file must sit in the startup
         ' folder or the call throws.
         System.Diagnostics.Process.Start(Application.StartupPath & "\CALTETRO data validation.pdf")
     End Sub
 
-    Private Sub CmdNotepad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdNotepad.Click
+    Private Sub CmdMethodology_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMethodology.Click
         System.Diagnostics.Process.Start(Application.StartupPath & "\FOCUS Standardized CALTETRO Mapping Strategy v3.pdf")
     End Sub
 
@@ -117,14 +117,14 @@ Public Class FrmSideBar
 
     End Sub
 
-    Private Sub CmdClient_Details_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdClient_Details.Click
+    Private Sub CmdSelectDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSelectDatabase.Click
         If (AppType = AppTypes.Server_Base) Then
 
         End If
-        Dim frmperson1 As frmDBSelection = New frmDBSelection()
-        frmperson1.StartPosition = FormStartPosition.CenterScreen
+        Dim DBSelection As frmDBSelection = New frmDBSelection()
+        DBSelection.StartPosition = FormStartPosition.CenterScreen
         ' Modal and owned by the default FrmMain instance; returns only when the dialog closes.
-        frmperson1.ShowDialog(FrmMain)
+        DBSelection.ShowDialog(FrmMain)
     End Sub
 
 

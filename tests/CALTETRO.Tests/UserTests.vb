@@ -37,7 +37,7 @@
         Assert.IsNotNull(Main, String.Join("|", Messages))
         Assert.AreEqual("admin", User_ACodes)
         Assert.AreEqual(1, User_NCodes)
-        Assert.IsTrue(Main.MdiChildren.OfType(Of FrmSideBar).Single().CmdClient_Details.Enabled)
+        Assert.IsTrue(Main.MdiChildren.OfType(Of FrmSideBar).Single().CmdSelectDatabase.Enabled)
     End Sub
 
     <Test> Public Sub AnAddedUserLogsInWithTheRightsGiven()
