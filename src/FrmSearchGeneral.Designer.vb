@@ -21,16 +21,16 @@ Partial Class FrmSearchGeneral
     Private Sub InitializeComponent()
         Me.DGV = New System.Windows.Forms.DataGridView()
         Me.Sr_No = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.CmbViewAll = New System.Windows.Forms.Button()
+        Me.CmdViewAll = New System.Windows.Forms.Button()
         Me.GB = New System.Windows.Forms.GroupBox()
-        Me.TxtFirstName = New System.Windows.Forms.TextBox()
+        Me.TxtValue = New System.Windows.Forms.TextBox()
         Me.CmbCategory = New System.Windows.Forms.ComboBox()
-        Me.CmbClass = New System.Windows.Forms.ComboBox()
+        Me.CmbSearchBy = New System.Windows.Forms.ComboBox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.CmbCancel = New System.Windows.Forms.Button()
-        Me.CmbOK = New System.Windows.Forms.Button()
-        Me.CmbSearch = New System.Windows.Forms.Button()
+        Me.CmdCancel = New System.Windows.Forms.Button()
+        Me.CmdOK = New System.Windows.Forms.Button()
+        Me.CmdSearch = New System.Windows.Forms.Button()
         CType(Me.DGV, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GB.SuspendLayout()
         Me.SuspendLayout()
@@ -57,22 +57,22 @@ Partial Class FrmSearchGeneral
         Me.Sr_No.HeaderText = "Sr. No."
         Me.Sr_No.Name = "Sr_No"
         '
-        'CmbViewAll
+        'CmdViewAll
         '
-        Me.CmbViewAll.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.CmbViewAll.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmbViewAll.Location = New System.Drawing.Point(587, 52)
-        Me.CmbViewAll.Name = "CmbViewAll"
-        Me.CmbViewAll.Size = New System.Drawing.Size(76, 25)
-        Me.CmbViewAll.TabIndex = 82
-        Me.CmbViewAll.Text = "&View All"
-        Me.CmbViewAll.UseVisualStyleBackColor = True
+        Me.CmdViewAll.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdViewAll.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdViewAll.Location = New System.Drawing.Point(587, 52)
+        Me.CmdViewAll.Name = "CmdViewAll"
+        Me.CmdViewAll.Size = New System.Drawing.Size(76, 25)
+        Me.CmdViewAll.TabIndex = 82
+        Me.CmdViewAll.Text = "&View All"
+        Me.CmdViewAll.UseVisualStyleBackColor = True
         '
         'GB
         '
-        Me.GB.Controls.Add(Me.TxtFirstName)
+        Me.GB.Controls.Add(Me.TxtValue)
         Me.GB.Controls.Add(Me.CmbCategory)
-        Me.GB.Controls.Add(Me.CmbClass)
+        Me.GB.Controls.Add(Me.CmbSearchBy)
         Me.GB.Controls.Add(Me.Label3)
         Me.GB.Controls.Add(Me.Label2)
         Me.GB.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -83,15 +83,15 @@ Partial Class FrmSearchGeneral
         Me.GB.TabStop = False
         Me.GB.Text = "Enter Search Criteria"
         '
-        'TxtFirstName
+        'TxtValue
         '
-        Me.TxtFirstName.BackColor = System.Drawing.SystemColors.Control
-        Me.TxtFirstName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.TxtFirstName.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TxtFirstName.Location = New System.Drawing.Point(162, 63)
-        Me.TxtFirstName.Name = "TxtFirstName"
-        Me.TxtFirstName.Size = New System.Drawing.Size(206, 22)
-        Me.TxtFirstName.TabIndex = 84
+        Me.TxtValue.BackColor = System.Drawing.SystemColors.Control
+        Me.TxtValue.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtValue.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtValue.Location = New System.Drawing.Point(162, 63)
+        Me.TxtValue.Name = "TxtValue"
+        Me.TxtValue.Size = New System.Drawing.Size(206, 22)
+        Me.TxtValue.TabIndex = 84
         '
         'CmbCategory
         '
@@ -104,16 +104,16 @@ Partial Class FrmSearchGeneral
         Me.CmbCategory.Size = New System.Drawing.Size(59, 23)
         Me.CmbCategory.TabIndex = 83
         '
-        'CmbClass
+        'CmbSearchBy
         '
-        Me.CmbClass.BackColor = System.Drawing.SystemColors.Control
-        Me.CmbClass.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.CmbClass.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.CmbClass.FormattingEnabled = True
-        Me.CmbClass.Location = New System.Drawing.Point(97, 30)
-        Me.CmbClass.Name = "CmbClass"
-        Me.CmbClass.Size = New System.Drawing.Size(271, 23)
-        Me.CmbClass.TabIndex = 76
+        Me.CmbSearchBy.BackColor = System.Drawing.SystemColors.Control
+        Me.CmbSearchBy.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CmbSearchBy.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmbSearchBy.FormattingEnabled = True
+        Me.CmbSearchBy.Location = New System.Drawing.Point(97, 30)
+        Me.CmbSearchBy.Name = "CmbSearchBy"
+        Me.CmbSearchBy.Size = New System.Drawing.Size(271, 23)
+        Me.CmbSearchBy.TabIndex = 76
         '
         'Label3
         '
@@ -135,52 +135,52 @@ Partial Class FrmSearchGeneral
         Me.Label2.TabIndex = 77
         Me.Label2.Text = " Search &By :"
         '
-        'CmbCancel
+        'CmdCancel
         '
-        Me.CmbCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.CmbCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.CmbCancel.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmbCancel.Location = New System.Drawing.Point(587, 86)
-        Me.CmbCancel.Name = "CmbCancel"
-        Me.CmbCancel.Size = New System.Drawing.Size(76, 25)
-        Me.CmbCancel.TabIndex = 80
-        Me.CmbCancel.Text = "&Cancel"
-        Me.CmbCancel.UseVisualStyleBackColor = True
+        Me.CmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CmdCancel.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdCancel.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdCancel.Location = New System.Drawing.Point(587, 86)
+        Me.CmdCancel.Name = "CmdCancel"
+        Me.CmdCancel.Size = New System.Drawing.Size(76, 25)
+        Me.CmdCancel.TabIndex = 80
+        Me.CmdCancel.Text = "&Cancel"
+        Me.CmdCancel.UseVisualStyleBackColor = True
         '
-        'CmbOK
+        'CmdOK
         '
-        Me.CmbOK.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.CmbOK.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmbOK.Location = New System.Drawing.Point(587, 86)
-        Me.CmbOK.Name = "CmbOK"
-        Me.CmbOK.Size = New System.Drawing.Size(76, 25)
-        Me.CmbOK.TabIndex = 79
-        Me.CmbOK.Text = "&OK"
-        Me.CmbOK.UseVisualStyleBackColor = True
+        Me.CmdOK.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdOK.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdOK.Location = New System.Drawing.Point(587, 86)
+        Me.CmdOK.Name = "CmdOK"
+        Me.CmdOK.Size = New System.Drawing.Size(76, 25)
+        Me.CmdOK.TabIndex = 79
+        Me.CmdOK.Text = "&OK"
+        Me.CmdOK.UseVisualStyleBackColor = True
         '
-        'CmbSearch
+        'CmdSearch
         '
-        Me.CmbSearch.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.CmbSearch.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmbSearch.Location = New System.Drawing.Point(587, 19)
-        Me.CmbSearch.Name = "CmbSearch"
-        Me.CmbSearch.Size = New System.Drawing.Size(76, 25)
-        Me.CmbSearch.TabIndex = 78
-        Me.CmbSearch.Text = "&Search"
-        Me.CmbSearch.UseVisualStyleBackColor = True
+        Me.CmdSearch.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdSearch.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdSearch.Location = New System.Drawing.Point(587, 19)
+        Me.CmdSearch.Name = "CmdSearch"
+        Me.CmdSearch.Size = New System.Drawing.Size(76, 25)
+        Me.CmdSearch.TabIndex = 78
+        Me.CmdSearch.Text = "&Search"
+        Me.CmdSearch.UseVisualStyleBackColor = True
         '
         'FrmSearchGeneral
         '
-        Me.AcceptButton = Me.CmbSearch
+        Me.AcceptButton = Me.CmdSearch
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.CmbCancel
+        Me.CancelButton = Me.CmdCancel
         Me.ClientSize = New System.Drawing.Size(666, 409)
-        Me.Controls.Add(Me.CmbViewAll)
+        Me.Controls.Add(Me.CmdViewAll)
         Me.Controls.Add(Me.GB)
-        Me.Controls.Add(Me.CmbCancel)
-        Me.Controls.Add(Me.CmbOK)
-        Me.Controls.Add(Me.CmbSearch)
+        Me.Controls.Add(Me.CmdCancel)
+        Me.Controls.Add(Me.CmdOK)
+        Me.Controls.Add(Me.CmdSearch)
         Me.Controls.Add(Me.DGV)
         Me.KeyPreview = True
         Me.MaximizeBox = False
@@ -197,15 +197,15 @@ Partial Class FrmSearchGeneral
 
     End Sub
     Friend WithEvents DGV As System.Windows.Forms.DataGridView
-    Friend WithEvents CmbViewAll As System.Windows.Forms.Button
+    Friend WithEvents CmdViewAll As System.Windows.Forms.Button
     Friend WithEvents GB As System.Windows.Forms.GroupBox
-    Friend WithEvents TxtFirstName As System.Windows.Forms.TextBox
+    Friend WithEvents TxtValue As System.Windows.Forms.TextBox
     Friend WithEvents CmbCategory As System.Windows.Forms.ComboBox
-    Friend WithEvents CmbClass As System.Windows.Forms.ComboBox
+    Friend WithEvents CmbSearchBy As System.Windows.Forms.ComboBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents CmbCancel As System.Windows.Forms.Button
-    Friend WithEvents CmbOK As System.Windows.Forms.Button
-    Friend WithEvents CmbSearch As System.Windows.Forms.Button
+    Friend WithEvents CmdCancel As System.Windows.Forms.Button
+    Friend WithEvents CmdOK As System.Windows.Forms.Button
+    Friend WithEvents CmdSearch As System.Windows.Forms.Button
     Friend WithEvents Sr_No As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class

@@ -6,20 +6,20 @@ Public Class FrmSearchGeneral
     Private Sub FrmSearchGeneral_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DV = New DataView(MDset.Tables(SearchTableName))
         For Each Col As DataColumn In DV.Table.Columns
-            CmbClass.Items.Add(Col.ColumnName)
+            CmbSearchBy.Items.Add(Col.ColumnName)
         Next
-        CmbClass.SelectedIndex = 0
+        CmbSearchBy.SelectedIndex = 0
         SetDGVView(DGV)
         DGV.DataSource = DV
         DV.RowFilter = "1=0"
     End Sub
 
-    Private Sub CmbSearch_Click(sender As Object, e As EventArgs) Handles CmbSearch.Click
+    Private Sub CmdSearch_Click(sender As Object, e As EventArgs) Handles CmdSearch.Click
         ' The chosen field's value, as text, equals the Value typed; case does not matter.
-        DV.RowFilter = "Convert([" & CmbClass.Text & "], 'System.String')='" & TxtFirstName.Text.Trim.Replace("'", "''") & "'"
+        DV.RowFilter = "Convert([" & CmbSearchBy.Text & "], 'System.String')='" & TxtValue.Text.Trim.Replace("'", "''") & "'"
     End Sub
 
-    Private Sub CmbViewAll_Click(sender As Object, e As EventArgs) Handles CmbViewAll.Click
+    Private Sub CmdViewAll_Click(sender As Object, e As EventArgs) Handles CmdViewAll.Click
         DV.RowFilter = ""
     End Sub
 
@@ -27,12 +27,12 @@ Public Class FrmSearchGeneral
         If e.ColumnIndex = Sr_No.Index Then e.Value = e.RowIndex + 1
     End Sub
 
-    Private Sub CmbOK_Click(sender As Object, e As EventArgs) Handles CmbOK.Click, DGV.CellDoubleClick
+    Private Sub CmdOK_Click(sender As Object, e As EventArgs) Handles CmdOK.Click, DGV.CellDoubleClick
         If DGV.CurrentRow IsNot Nothing Then SelectedRow = CType(DGV.CurrentRow.DataBoundItem, DataRowView).Row
         Me.Close()
     End Sub
 
-    Private Sub CmbCancel_Click(sender As Object, e As EventArgs) Handles CmbCancel.Click
+    Private Sub CmdCancel_Click(sender As Object, e As EventArgs) Handles CmdCancel.Click
         ' Also closes a modeless form, where the button's DialogResult does not.
         Me.Close()
     End Sub

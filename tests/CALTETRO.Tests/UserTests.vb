@@ -82,19 +82,19 @@
         AddUser(Main, "field2", "pass456")
         Dim Frm As FrmUserManagementNew = Main.ActiveMdiChild
         Main.TS.Items("Cancel").PerformClick()
-        Searching = Sub(S) S.CmbCancel.PerformClick()
+        Searching = Sub(S) S.CmdCancel.PerformClick()
         Main.TS.Items("Find").PerformClick()
         Assert.IsFalse(Main.TS.Items("Edit").Enabled Or Main.TS.Items("Delete").Enabled)
 
         Dim Listed(1) As Integer
         Searching = Sub(S)
-                        S.CmbViewAll.PerformClick()
+                        S.CmdViewAll.PerformClick()
                         Listed(0) = S.DGV.Rows.Count
-                        S.CmbClass.Text = "User_ACode"
-                        S.TxtFirstName.Text = "FIELD2"
-                        S.CmbSearch.PerformClick()
+                        S.CmbSearchBy.Text = "User_ACode"
+                        S.TxtValue.Text = "FIELD2"
+                        S.CmdSearch.PerformClick()
                         Listed(1) = S.DGV.Rows.Count
-                        S.CmbOK.PerformClick()
+                        S.CmdOK.PerformClick()
                     End Sub
         Main.TS.Items("Find").PerformClick()
         Assert.AreEqual({3, 1}, Listed)

@@ -133,11 +133,11 @@ Imports DocumentFormat.OpenXml.Spreadsheet
         Frm = Main.MdiChildren.OfType(Of FrmWMP_Entry).Single()
         Dim Found As Integer
         Searching = Sub(S)
-                        S.CmbClass.Text = "dorvomex_id"
-                        S.TxtFirstName.Text = "AF0101001"
-                        S.CmbSearch.PerformClick()
+                        S.CmbSearchBy.Text = "dorvomex_id"
+                        S.TxtValue.Text = "AF0101001"
+                        S.CmdSearch.PerformClick()
                         Found = S.DGV.Rows.Count
-                        S.CmbOK.PerformClick()
+                        S.CmdOK.PerformClick()
                     End Sub
         Main.TS.Items("Find").PerformClick()
         Assert.AreEqual(1, Found)
