@@ -7,7 +7,7 @@ Public Class FrmChangePassWord
     Private _EncryptPWD As String = "<encryption-password>"
     Dim FrmMeMdi As FrmMain
 
-    Public Sub FillGride()
+    Public Sub FillGrid()
         Dim Temp As New DataSet
         Try
         Catch ex As Exception
@@ -171,7 +171,7 @@ Public Class FrmChangePassWord
 
     Private Sub CmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOK.Click
         If CmbUserID.Text <> "<<SELECT>>" Then
-            FillGride()
+            FillGrid()
             procSave()
         End If
     End Sub

@@ -17,7 +17,7 @@ Public Class FrmUserManagementNew
         SetToolBarStatus(Me, tlbState, TableName)
     End Sub
 
-    Public Sub FillGride()
+    Public Sub FillGrid()
         Dim dset As New DataSet
         Try
             DT = MDset.Tables("User_Master")
@@ -193,7 +193,7 @@ Public Class FrmUserManagementNew
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
-            FillGride()
+            FillGrid()
         Finally
 
         End Try
@@ -293,7 +293,7 @@ Public Class FrmUserManagementNew
             If DeleteRecord(TableName, "User_NCode=" & NCode) = True Then
                 tlbState = ToolbarState.StateFind
                 SetToolBarStatus(Me, tlbState, TableName)
-                ClearCtl() : FillGride()
+                ClearCtl() : FillGrid()
                 MsgBox("Deleted Successfully", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
@@ -437,7 +437,7 @@ Public Class FrmUserManagementNew
             Me.Top = Sidebar.Top
             Me.Height = Sidebar.Height
             Me.Width = 835
-            FillGride()
+            FillGrid()
             tlbState = CInt(CurTlbStatus)
             SetToolBarStatus(Me, tlbState)
             GB.Enabled = False

@@ -20,7 +20,7 @@ Public Class FrmWMP_Entry
         SetToolBarStatus(Me, tlbState, TableName)
     End Sub
 
-    Sub FillGride()
+    Sub FillGrid()
         Dim DSet As New DataSet
 
         Try
@@ -536,7 +536,7 @@ Public Class FrmWMP_Entry
     Private Sub FrmWMP_Entry_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             FrmMeMdi = CType(Me.MdiParent, FrmMain)
-            Call FillGride()
+            Call FillGrid()
             tlbState = CurTlbStatus
             SetToolBarStatus(Me, tlbState, "")
             SplitContainer1.Panel1.Enabled = False
@@ -630,7 +630,7 @@ Public Class FrmWMP_Entry
             Next
             Return True
         Catch ex As Exception
-            ' On failure the message is shown and False is returned. FillGride ignores the result.
+            ' On failure the message is shown and False is returned. FillGrid ignores the result.
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return False
