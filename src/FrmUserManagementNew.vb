@@ -203,7 +203,7 @@ Public Class FrmUserManagementNew
     End Sub
 
     Sub procCancel()
-        SetToolBarStatus(Me, 0)
+        SetToolBarStatus(Me, ToolbarState.StateFind)
         SetState(4) = 0
         tlbState = ToolbarState.StateFind
         SetStatusMessage("", Me)
