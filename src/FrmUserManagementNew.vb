@@ -34,32 +34,32 @@ Public Class FrmUserManagementNew
         CheckValidation = False
 
         If TxtName.Text.Trim = "" Then
-            Errpro.SetError(TxtName, "Please enter User Name")
-            MsgBox(Errpro.GetError(TxtName), MsgBoxStyle.Critical)
+            ErrPro.SetError(TxtName, "Please enter User Name")
+            MsgBox(ErrPro.GetError(TxtName), MsgBoxStyle.Critical)
             TxtName.Focus()
         ElseIf TxtUserID.Text.Trim = "" Then
-            Errpro.SetError(TxtUserID, "Please enter User ID")
-            MsgBox(Errpro.GetError(TxtUserID), MsgBoxStyle.Critical)
+            ErrPro.SetError(TxtUserID, "Please enter User ID")
+            MsgBox(ErrPro.GetError(TxtUserID), MsgBoxStyle.Critical)
             TxtUserID.Focus()
         ElseIf TxtUserID.Text.Trim.Length < 5 Or TxtUserID.Text.Trim.Length > TxtUserID.MaxLength Then
             ErrPro.SetError(TxtUserID, "Please enter User ID minimum 5 characters and maximum " & TxtUserID.MaxLength & " characters")
-            MsgBox(Errpro.GetError(TxtUserID), MsgBoxStyle.Critical)
+            MsgBox(ErrPro.GetError(TxtUserID), MsgBoxStyle.Critical)
             TxtUserID.Focus()
         ElseIf TxtPW.Text.Trim = "" Then
-            Errpro.SetError(TxtPW, "Please enter Password")
-            MsgBox(Errpro.GetError(TxtPW), MsgBoxStyle.Critical)
+            ErrPro.SetError(TxtPW, "Please enter Password")
+            MsgBox(ErrPro.GetError(TxtPW), MsgBoxStyle.Critical)
             TxtPW.Focus()
         ElseIf TxtPW.Text.Trim.Length < 5 Or TxtPW.Text.Trim.Length > TxtPW.MaxLength Then
             ErrPro.SetError(TxtPW, "Please enter Password minimum 5 characters and maximum " & TxtPW.MaxLength & " characters")
-            MsgBox(Errpro.GetError(TxtPW), MsgBoxStyle.Critical)
+            MsgBox(ErrPro.GetError(TxtPW), MsgBoxStyle.Critical)
             TxtPW.Focus()
         ElseIf CmbActiveFlag.Text = " " Then
-            Errpro.SetError(CmbActiveFlag, "Please Select Active Flag")
-            MsgBox(Errpro.GetError(CmbActiveFlag), MsgBoxStyle.Critical)
+            ErrPro.SetError(CmbActiveFlag, "Please Select Active Flag")
+            MsgBox(ErrPro.GetError(CmbActiveFlag), MsgBoxStyle.Critical)
             CmbActiveFlag.Focus()
         ElseIf CmbUserManagement.Text = " " Then
-            Errpro.SetError(CmbUserManagement, "Please Define User Role")
-            MsgBox(Errpro.GetError(CmbUserManagement), MsgBoxStyle.Critical)
+            ErrPro.SetError(CmbUserManagement, "Please Define User Role")
+            MsgBox(ErrPro.GetError(CmbUserManagement), MsgBoxStyle.Critical)
             CmbUserManagement.Focus()
         Else
             Dim s As String
@@ -71,12 +71,12 @@ Public Class FrmUserManagementNew
 
             If FindRecord(TableName, "User_ACode", s) >= 1 Then
                 ErrPro.SetError(TxtUserID, "User ID '" & TxtUserID.Text & "' already exit")
-                MsgBox(Errpro.GetError(TxtUserID), MsgBoxStyle.Critical)
+                MsgBox(ErrPro.GetError(TxtUserID), MsgBoxStyle.Critical)
                 TxtUserID.Focus()
             ElseIf FindRecord(TableName, "Passwords", "Passwords='" & TxtPW.Text.Trim.Replace("'", "''") & _
             "' AND User_NCode<>" & NCode) >= 1 Then
                 ErrPro.SetError(TxtPW, "Password already use by another user")
-                MsgBox(Errpro.GetError(TxtPW), MsgBoxStyle.Critical)
+                MsgBox(ErrPro.GetError(TxtPW), MsgBoxStyle.Critical)
                 TxtPW.Focus()
             Else : CheckValidation = True
             End If
@@ -230,7 +230,7 @@ Public Class FrmUserManagementNew
         End Try
     End Sub
 
-    Private Sub FillUserRoles(ByVal Ctl As COMBOBOX)
+    Private Sub FillUserRoles(ByVal Ctl As ComboBox)
         Dim DSet As DataSet
         Try
             DSet = FillCombo("Restriction_Master", "Restriction_NCode", "Description")
