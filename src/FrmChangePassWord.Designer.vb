@@ -31,7 +31,7 @@ Partial Class FrmChangePassWord
         Me.TxtNewPW = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.CmbUserID = New System.Windows.Forms.ComboBox()
-        Me.LblName = New System.Windows.Forms.Label()
+        Me.LblUserID = New System.Windows.Forms.Label()
         Me.CmdCancel = New System.Windows.Forms.Button()
         Me.CmdOK = New System.Windows.Forms.Button()
         CType(Me.ErrPro, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -65,7 +65,7 @@ Partial Class FrmChangePassWord
         Me.GB.Controls.Add(Me.Label1)
         Me.GB.Controls.Add(Me.CmbUserID)
         Me.GB.Controls.Add(Me.TxtCurrentPW)
-        Me.GB.Controls.Add(Me.LblName)
+        Me.GB.Controls.Add(Me.LblUserID)
         Me.GB.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.GB.Font = New System.Drawing.Font("Times New Roman", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GB.Location = New System.Drawing.Point(31, 21)
@@ -167,15 +167,15 @@ Partial Class FrmChangePassWord
         Me.CmbUserID.Sorted = True
         Me.CmbUserID.TabIndex = 0
         '
-        'LblName
+        'LblUserID
         '
-        Me.LblName.AutoSize = True
-        Me.LblName.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LblName.Location = New System.Drawing.Point(82, 42)
-        Me.LblName.Name = "LblName"
-        Me.LblName.Size = New System.Drawing.Size(49, 15)
-        Me.LblName.TabIndex = 21
-        Me.LblName.Text = "User ID"
+        Me.LblUserID.AutoSize = True
+        Me.LblUserID.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblUserID.Location = New System.Drawing.Point(82, 42)
+        Me.LblUserID.Name = "LblUserID"
+        Me.LblUserID.Size = New System.Drawing.Size(49, 15)
+        Me.LblUserID.TabIndex = 21
+        Me.LblUserID.Text = "User ID"
         '
         'CmdCancel
         '
@@ -226,7 +226,7 @@ Partial Class FrmChangePassWord
     Friend WithEvents ErrPro As System.Windows.Forms.ErrorProvider
     Friend WithEvents GB As System.Windows.Forms.GroupBox
     Friend WithEvents TxtCurrentPW As System.Windows.Forms.TextBox
-    Friend WithEvents LblName As System.Windows.Forms.Label
+    Friend WithEvents LblUserID As System.Windows.Forms.Label
     Friend WithEvents CmbUserID As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
