@@ -1,7 +1,6 @@
 Public Class FrmChangePassWord
     'Source of Data
     Dim TableName As String = "User_Master"
-    Dim NCode As Long
     Dim DT As New DataTable
     Dim MyDR() As DataRow
     Private _EncryptPWD As String = "<encryption-password>"
@@ -93,7 +92,6 @@ Public Class FrmChangePassWord
     End Function
 
     Private Sub ClearCtl()
-        NCode = 0
         CmbUserID.SelectedValue = 0
         TxtUserName.Text = ""
         TxtCurrentPW.Text = ""

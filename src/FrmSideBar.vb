@@ -1,6 +1,4 @@
 Public Class FrmSideBar
-    Dim SetState(5) As Integer
-    Dim SetMsgState(5) As String
     Private tlbState As ToolbarState
     Private Sub FrmSideBar_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Toolbar state is reset each time this form gains focus.

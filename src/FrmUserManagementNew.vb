@@ -1,8 +1,6 @@
 Imports System.ComponentModel
 
 Public Class FrmUserManagementNew
-    Dim SetState(5) As Integer
-    Dim SetMsgState(5) As String
     Dim tlbState As ToolbarState
     Dim CurTlbStatus As String
     Dim TableName As String = "User_Master"
@@ -10,7 +8,6 @@ Public Class FrmUserManagementNew
     Dim CurRow As Long
     Dim Create_Users, Create_Dates As String
     Dim DT As New DataTable
-    Dim DSet As New DataSet
 
     Dim FrmMeMdi As FrmMain
     Private Sub FrmUserManagementNew_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -101,7 +98,6 @@ Public Class FrmUserManagementNew
         ClearCtl()
         GB.Enabled = True
         TxtName.Focus()
-        SetState(2) = 1
         tlbState = ToolbarState.StateAdd
         SetToolBarStatus(Me, tlbState, TableName)
     End Sub
@@ -204,7 +200,6 @@ Public Class FrmUserManagementNew
 
     Sub procCancel()
         SetToolBarStatus(Me, ToolbarState.StateFind)
-        SetState(4) = 0
         tlbState = ToolbarState.StateFind
         SetStatusMessage("", Me)
         ClearCtl()
@@ -212,7 +207,7 @@ Public Class FrmUserManagementNew
     End Sub
 
     Sub procClose()
-        DT = Nothing : DSet = Nothing
+        DT = Nothing
         procCancel()
         Me.Close()
         FrmMeMdi.TS.Visible = False
