@@ -15,14 +15,11 @@ Public Class FrmUserManagementNew
     End Sub
 
     Public Sub FillGrid()
-        Dim dset As New DataSet
         Try
             DT = MDset.Tables("User_Master")
             DGV.DataSource = DT
         Catch ex As Exception
             Throw ex
-        Finally
-            dset = Nothing
         End Try
     End Sub
 
